@@ -1,0 +1,142 @@
+Imports RenleTro.Logger
+Imports RenleTro.Utility
+Imports RenleTro.RFID.ThingMagic
+
+Namespace VisibilityStation
+Partial Public Class frmProcess
+    Inherits System.Windows.Forms.Form
+
+    ' -- [Private Member Variables] -- '
+    ' -- State Machine Related -- '
+
+    ' -[Private Functions] - '
+    Private Sub SubscribeEvents()
+        Try
+            ' Setup event handlers for the RFID reader
+            AddHandler _reader.ConnectionStatusChanged, AddressOf OnConnectionStatusChanged
+            AddHandler _reader.TagsRead, AddressOf HandleTagsRead
+            AddHandler _reader.StatusChanged, AddressOf OnStatusChanged
+        Catch ex As Exception
+            LogError("Failure in " & Me.ToString & ". " & ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub SubscribeFallbackEvents()
+        Try
+            ' Remove event handlers for the RFID reader
+            RemoveHandler _reader.ConnectionStatusChanged, AddressOf OnConnectionStatusChanged
+            RemoveHandler _reader.TagsRead, AddressOf HandleTagsRead
+            RemoveHandler _reader.StatusChanged, AddressOf OnStatusChanged
+        Catch ex As Exception
+            LogError("Failure in " & Me.ToString & ". " & ex.ToString)
+        End Try
+    End Sub
+
+    ' -[RFIDReader Event Handlers] - '
+    Private Sub OnConnectionStatusChanged(ByVal connected As Boolean)
+        Try
+            If (Me.InvokeRequired) Then
+                Dim d As M5eControl.ConnectionStatusChangedDelegate
+                d = New M5eControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged)
+                ' Re-enters this handler on the UI thread without waiting. The reader's thread
+                ' returns at once, and the label and flag updates happen on the second call.
+                Me.BeginInvoke(d, New Object() {connected})
+            ElseIf (connected) Then
+                StatusLabelSecondary.Text = "Connection Status: Connected"
+                StatusLabelSecondary.ForeColor = Color.Green
+                _autoRestart = True
+                Call ApplyAntennaSetting()
+            Else
+                _autoRestart = False
+                StatusLabelSecondary.Text = "Connection Status: Not Connected"
+                StatusLabelSecondary.ForeColor = Color.Red
+                ' The device search runs only while no status text is held, so a value already
+                ' known is reused.
+                If _statusText Is Nothing OrElse String.IsNullOrEmpty(_statusText.Trim()) Then
+                    Call FindDeviceSerialNumber()
+                End If
+            End If
+            Call UpdateHostStatus()
+        Catch ex As Exception
+            LogError("Failure in " & Me.ToString & ". " & ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub OnStatusChanged(ByVal oReader As M5eControl, ByVal oReaderStatus As M5eControl.CtrlState)
+        Try
+            If (Me.InvokeRequired) Then
+                Dim d As M5eControl.StatusChangeDelegate
+                d = New M5eControl.StatusChangeDelegate(AddressOf OnStatusChanged)
+                ' Same marshalling as the connection handler. The array must list both arguments
+                ' in the delegate's parameter order.
+                Me.BeginInvoke(d, New Object() {oReader, oReaderStatus})
+            Else
+                ' Set the state members to the new reader status.
+                If (_readerState <> oReaderStatus) Then
+                    _readerState = oReaderStatus
+                    LogDebug(Me.ToString & ".Reader_StatusChangedHandler() - New ReaderStatus = " & Convert.ToString(oReaderStatus))
+                End If
+                Select Case (oReaderStatus)
+                    ' The Reader's transitioned to a new state.
+                    Case (M5eControl.CtrlState.Idle)
+                        RefreshTimer.Enabled = True
+                        LogDebug(Me.ToString & ".Reader_StatusChangedHandler() - New ReaderStatus = IDLE")
+                        ApplyAntennaSetting()
+                    Case (M5eControl.CtrlState.Faulted)
+                        RefreshTimer.Enabled = True
+                        If _statusText Is Nothing OrElse String.IsNullOrEmpty(_statusText.Trim()) Then
+                            FindDeviceSerialNumber()
+                            ' A port that is already set is kept. The status text only fills in a
+                            ' blank port.
+                            If _reader.Port Is Nothing OrElse String.IsNullOrEmpty(_reader.Port.Trim()) Then
+                                _reader.Port = _statusText
+                            End If
+                        End If
+                        DisconnectReader()
+                        ' This runs on the UI thread, so the form stops responding for the
+                        ' one-second pause between disconnect and reconnect.
+                        System.Threading.Thread.Sleep(1000)
+                        ConnectReader()
+                    Case (M5eControl.CtrlState.Stopped)
+                        RefreshTimer.Enabled = True
+                        DisconnectReader()
+                        System.Threading.Thread.Sleep(1000)
+                        ConnectReader()
+                    Case (M5eControl.CtrlState.ReadingTag)
+                        ' The refresh timer stays off while a tag operation is in progress. Any
+                        ' idle, faulted or stopped report turns it back on.
+                        RefreshTimer.Enabled = False
+                    Case (M5eControl.CtrlState.WritingTag)
+                        RefreshTimer.Enabled = False
+                End Select
+            End If
+        Catch ex As Exception
+            LogError("Failure in " & Me.ToString & ". " & ex.ToString)
+        End Try
+    End Sub
+
+    ' -[Private State Machine Functions] - '
+    Private Sub ApplyAntennaSetting()
+        Try
+            If Not (_readerState = M5eControl.CtrlState.Idle) Then
+                _reader.SetLightState(M5eControl.ActivityState.IDLE)
+            End If
+        Catch ex As Exception
+            LogError("Failure in " & Me.ToString & ". " & ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub InitializeView()
+        Try
+            _reader.Initialize()
+            ' The timer stays off until the reader reports its first state.
+            RefreshTimer.Enabled = False
+            StatusLabelSecondary.ForeColor = SystemColors.ControlText
+            StatusLabelSecondary.BackColor = SystemColors.Control
+        Catch ex As Exception
+            LogError("Failure in " & Me.ToString & ". " & ex.ToString)
+        End Try
+    End Sub
+
+End Class
+End Namespace

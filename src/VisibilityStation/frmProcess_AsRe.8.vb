@@ -1,0 +1,89 @@
+Option Explicit On
+
+Imports RenleTro.Data
+Imports System.Drawing.Printing
+Imports RenleTro.Data.BusinessObjects
+Imports VisibilityStation.frmScan
+Imports VisibilityStation.Scanning
+Imports RenleTro
+Imports RenleTro.Utilities
+Imports RenleTro.ControlObjects
+Imports RenleTro.RFID.ThingMagic
+Imports RenleTro.RFID.Util
+Imports System.Xml.Serialization
+Imports VisibilityStation.Printing
+
+Namespace VisibilityStation
+Partial Public Class frmProcess_AsRe
+    Inherits System.Windows.Forms.Form
+
+#Region " Local Variables "
+#End Region
+
+#Region " Printing "
+    Private Sub SubscribePrinterStatus()
+        Try
+            Try
+                ' The inner Try lets the disconnect still run if unhooking throws, such as when no
+                ' printer is set.
+                RemoveHandler App2.[Shared].Printer.ConnectionStatusChanged, AddressOf OnConnectionStatusChanged
+            Catch ex As Exception
+            End Try
+
+            If App2.[Shared].Printer IsNot Nothing Then
+                If App2.[Shared].Printer.IsConnected Then
+                    ' Waits up to 5000 ms so pending output can finish before the disconnect. The
+                    ' result is not used.
+                    Dim idle As Boolean = App2.[Shared].Printer.WaitForIdle(5000)
+                End If
+            End If
+            Threading.Thread.Sleep(500)
+            If App2.[Shared].Printer IsNot Nothing Then
+                If App2.[Shared].Printer.IsConnected Then
+                    App2.[Shared].Printer.Disconnect()
+                End If
+            End If
+            ' Clearing the shared reference makes every later status read show not ready.
+            App2.[Shared].Printer = Nothing
+        Catch err As Exception
+            Logger.LogMessage(Logger.LogLevel.Error, "Failed to release printer {0} in module {1}: {2}", Me.Name, "SubscribePrinterStatus", err.Message)
+        End Try
+    End Sub
+
+    Private Sub OnConnectionStatusChanged(ByVal thePrinter As PrinterControl, ByVal IsReady As Boolean)
+
+        If InvokeRequired Then
+            'We've been called on the wrong thread, reinvoke this call on the correct thread.
+            BeginInvoke(New PrinterControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged), thePrinter, IsReady)
+        Else
+            ' Reads readiness from the shared printer again instead of using the IsReady argument.
+            UpdateStatusDisplay()
+        End If
+
+    End Sub
+
+    Private Sub UpdateStatusDisplay()
+        Try
+            Dim IsReady As Boolean = False
+            If App2.[Shared].Printer IsNot Nothing Then
+                IsReady = App2.[Shared].Printer.IsReady
+            End If
+
+            ItemStatusLabel.Text = If(IsReady, ControlResources.Printer_ReadyText, ControlResources.Printer_NotReadyText)
+            ItemStatusLabel.Image = If(IsReady, My.Resources.Resources.PrinterReady, My.Resources.Resources.PrinterNotReady)
+
+        Catch err As Exception
+            Logger.LogMessage(Logger.LogLevel.Error, "Failed to select printer {0} in module {1}: {2}", Me.Name, "UpdateStatusDisplay", err.Message)
+        End Try
+    End Sub
+
+    Private Sub OnFormShown(ByVal sender As Object, ByVal e As EventArgs)
+        ' Needs App2.[Shared].Printer to be set before the form is shown.
+        App2.[Shared].Printer.Connect()
+    End Sub
+
+#End Region
+
+
+End Class
+End Namespace
