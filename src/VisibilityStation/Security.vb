@@ -67,7 +67,7 @@ Public Module Security
 
     Public Function EncryptStringHMACRIPEMD160(ByVal PlainTextString As String, Salt As String) As String
         Dim IncomingAsByte() As Byte = ASCIIEncoding.ASCII.GetBytes(PlainTextString)
-        Dim HMACRIPEMD160 As New System.Security.Cryptography.HMACSHA1(ASCIIEncoding.ASCII.GetBytes(Salt))
+        Dim HMACRIPEMD160 As New System.Security.Cryptography.HMACRIPEMD160(ASCIIEncoding.ASCII.GetBytes(Salt))
         Dim OutputAsByte() As Byte = HMACRIPEMD160.ComputeHash(IncomingAsByte)
         Dim OutputAsString As String = BitConverter.ToString(OutputAsByte)
         Return OutputAsString
