@@ -1,8 +1,8 @@
 Imports System.Net
 Imports System.Runtime.CompilerServices
 Imports Westwind.Utilities.Configuration
-Imports NorthernApex
-Imports NorthernApex.RFID.EPCglobal
+Imports RenleTro
+Imports RenleTro.RFID.EPCglobal
 Imports System.Text
 
 Namespace App2

@@ -1,9 +1,9 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.ComponentModel
-Imports NorthernApex.CabineTRACK
-Imports NorthernApex.CabineTRACK.Omega
-Imports NorthernApex.Logger
+Imports RenleTro.CabineTRACK
+Imports RenleTro.CabineTRACK.Omega
+Imports RenleTro.Logger
 Imports VisibilityStation
 
 Namespace App2

@@ -67,7 +67,7 @@ Public Class PrinterLabel
             Return ret
         Catch ex As Exception
             ' Only the message is logged, not the stack trace or the input values.
-            NorthernApex.Logger.Log(NorthernApex.Logger.LogLevel.Error, "BuildLabelFormat failed: {0}", ex.Message)
+            RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Error, "BuildLabelFormat failed: {0}", ex.Message)
         End Try
 
         Return Nothing

@@ -112,7 +112,7 @@ Public Class RFIDTagManager
                     ' and the call returns 1.
                     If Me.mTagTimeoutRegister(TagId).IsExpired(Me.TagTimeout_ms) Then
                         result = 1
-                        Me.mTagTimeoutRegister(TagId).Refresh()
+                        Me.mTagTimeoutRegister(TagId).Update()
                     Else
                         result = 2
                     End If

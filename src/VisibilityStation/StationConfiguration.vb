@@ -23,6 +23,12 @@ Public Class StationConfiguration
 	Private Const DEFAULT_ENABLE_AUTOMATIC_HID_PATCH As Boolean = False
 	Private Const DEFAULT_HID_SERIAL_NUM As String = "xxx"
 	Private Const DEFAULT_INSTALLED_RESOURCE_CODE As String = "xxx"
+	Private Const DEFAULT_PRINTER_IP_ADDRESS As String = "127.0.0.1"
+	Private Const DEFAULT_IS_REWMJ As Boolean = False
+	Private Const DEFAULT_ACTIVATION_KEY As String = ""
+	Private Const DEFAULT_LICENSE_KEY As String = ""
+	Public Const ROOT_DRIVE_NAME As String = "/var/lib/VisibilityStation/"
+	Public Const STATION_CFG_FILE_NAME_XML As String = "VisibilityStation.config.xml"
 
 #End Region ' Private Constants
 

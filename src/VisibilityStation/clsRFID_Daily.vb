@@ -1,9 +1,9 @@
 Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
 Imports VisibilityStation.clsStation
-Imports NorthernApex
-Imports NorthernApex.Data
-Imports NorthernApex.Data.UserOptions
+Imports RenleTro
+Imports RenleTro.Data
+Imports RenleTro.Data.UserOptions
 
 Namespace VisibilityStation
 Public Class clsRFID_Daily

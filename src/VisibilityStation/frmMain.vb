@@ -1,6 +1,6 @@
 Imports System.Threading
-Imports NorthernApex.Logger
-Imports NorthernApex.CabineTRACK.Omega
+Imports RenleTro.Logger
+Imports RenleTro.CabineTRACK.Omega
 
 Namespace VisibilityStation
 Public Class frmMain
@@ -170,11 +170,11 @@ Public Class frmMain
 #Region " ThingMagic Reader API "
     Private Sub FindReaderSerialNumber()
         Try
-            Dim devices As List(Of NorthernApex.FTDI.FTDI.DeviceInfo) = Nothing
-            Dim status As NorthernApex.FTDI.FTDI.StatusCode = NorthernApex.FTDI.FTDI.StatusCode.OK
+            Dim devices As List(Of RenleTro.FTDI.FTDI.DeviceInfo) = Nothing
+            Dim status As RenleTro.FTDI.FTDI.StatusCode = RenleTro.FTDI.FTDI.StatusCode.OK
 
-            If NorthernApex.FTDI.FTDI.GetDeviceList(devices, status) Then
-                For Each device As NorthernApex.FTDI.FTDI.DeviceInfo In devices
+            If RenleTro.FTDI.FTDI.GetDeviceList(devices, status) Then
+                For Each device As RenleTro.FTDI.FTDI.DeviceInfo In devices
                     ' Two device IDs are accepted. If several devices match, the last one listed
                     ' wins. If none match, the previous serial number is kept.
                     If device.ID = M6e_DevKit_PID OrElse device.ID = &H4036001 Then
@@ -219,7 +219,7 @@ Public Class frmMain
             End If
 
             m5e.Power = App.Configuration.ReaderPower
-            m5e.Antenna = NorthernApex.RFID.ThingMagic.Antennas.Antenna1
+            m5e.Antenna = RenleTro.RFID.ThingMagic.Antennas.Antenna1
             m5e.Connect()
 
         Catch ex As Exception
@@ -385,7 +385,7 @@ Public Class frmMain
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="args"></param>
-    Private Sub m5e_TagsRead(sender As M5eControl, args As System.Collections.Generic.List(Of NorthernApex.RFID.ThingMagic.C1G2.RFIDTag))
+    Private Sub m5e_TagsRead(sender As M5eControl, args As System.Collections.Generic.List(Of RenleTro.RFID.ThingMagic.C1G2.RFIDTag))
         Dim lastSeenTagId As String
         Dim bFirstPos As Boolean
         Dim listViewItem As ListViewItem
@@ -399,7 +399,7 @@ Public Class frmMain
             lastSeenTagId = String.Empty
             bFirstPos = False
 
-            For Each rfidTag As NorthernApex.RFID.ThingMagic.C1G2.RFIDTag In args
+            For Each rfidTag As RenleTro.RFID.ThingMagic.C1G2.RFIDTag In args
                 ' Only a tag whose EPC differs from the previous one, ignoring case, is handled.
                 ' The last EPC is kept across callbacks, so a tag that stays in view is parsed
                 ' once until another tag is seen. Two tags that alternate are each parsed again

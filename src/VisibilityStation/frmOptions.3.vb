@@ -1,6 +1,6 @@
 Imports Westwind.Utilities
 Imports Westwind.Utilities.Configuration
-Imports NorthernApex.RFID.ThingMagic
+Imports RenleTro.RFID.ThingMagic
 
 Namespace VisibilityStation
 Partial Public Class frmOptions

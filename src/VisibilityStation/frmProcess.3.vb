@@ -1,6 +1,6 @@
-Imports NorthernApex
-Imports NorthernApex.Logger
-Imports NorthernApex.RFID.EPCglobal
+Imports RenleTro
+Imports RenleTro.Logger
+Imports RenleTro.RFID.EPCglobal
 
 Namespace VisibilityStation
 Partial Public Class frmProcess
@@ -79,7 +79,7 @@ Partial Public Class frmProcess
             ' Raised off the UI thread, so this re-enters the same handler on the UI thread, where
             ' UpdateHostStatus runs. BeginInvoke queues the call and returns, so the raising
             ' thread is not blocked.
-            Me.BeginInvoke(New NorthernApex.CabineTRACK.Omega.HostControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged), New Object() {sender, e})
+            Me.BeginInvoke(New RenleTro.CabineTRACK.Omega.HostControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged), New Object() {sender, e})
         Else
             UpdateHostStatus()
         End If

@@ -2,8 +2,8 @@ Option Compare Text
 Option Explicit On
 Option Strict On
 Option Infer Off
-Imports NorthernApex.CabineTRACK.Omega
-Imports NorthernApex.Logger
+Imports RenleTro.CabineTRACK.Omega
+Imports RenleTro.Logger
 Imports App2
 
 Namespace VisibilityStation

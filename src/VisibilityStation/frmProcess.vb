@@ -1,7 +1,7 @@
 Imports System.Threading
-Imports RFID = NorthernApex.RFID.EPCglobal
-Imports NorthernApex.RFID.ThingMagic
-Imports NorthernApex.CabineTRACK.Omega
+Imports RFID = RenleTro.RFID.EPCglobal
+Imports RenleTro.RFID.ThingMagic
+Imports RenleTro.CabineTRACK.Omega
 Imports System.ComponentModel
 Imports System.Media
 

@@ -1,14 +1,14 @@
-Imports NorthernApex.UI.WinForms.Rendering
-Imports NorthernApex.UI.WinForms.Controls
-Imports NorthernApex.RFID.EPCglobal
+Imports RenleTro.UI.WinForms.Rendering
+Imports RenleTro.UI.WinForms.Controls
+Imports RenleTro.RFID.EPCglobal
 Imports System.Runtime.InteropServices
 Imports System.IO.Ports
 Imports System.Threading
 Imports System.Data.SqlClient
-Imports NorthernApex.Common
-Imports NorthernApex.Database
-Imports NorthernApex.Exceptions
-Imports NorthernApex.Logger
+Imports RenleTro.Common
+Imports RenleTro.Database
+Imports RenleTro.Exceptions
+Imports RenleTro.Logger
 Imports System.Media
 Namespace VisibilityStation
 Partial Public Class frmProcess_AsRe
@@ -23,11 +23,11 @@ Partial Public Class frmProcess_AsRe
     Friend WithEvents D20Label As System.Windows.Forms.Label
     Friend WithEvents ValueD20Label As System.Windows.Forms.Label
 
-    Public Property HostControl() As NorthernApex.CabineTRACK.Omega.HostControl
+    Public Property HostControl() As RenleTro.CabineTRACK.Omega.HostControl
         Get
             Return mHostCtrl
         End Get
-        Set(ByVal value As NorthernApex.CabineTRACK.Omega.HostControl)
+        Set(ByVal value As RenleTro.CabineTRACK.Omega.HostControl)
             mHostCtrl = value
         End Set
     End Property
@@ -155,7 +155,7 @@ Partial Public Class frmProcess_AsRe
         ' and RefreshHostStatus only ever touches controls on the UI thread, without blocking the
         ' sender.
         If (Me.InvokeRequired) Then
-            Me.BeginInvoke(New NorthernApex.CabineTRACK.Omega.HostControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged), _
+            Me.BeginInvoke(New RenleTro.CabineTRACK.Omega.HostControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged), _
                            sender, isStatus)
         Else
             RefreshHostStatus()

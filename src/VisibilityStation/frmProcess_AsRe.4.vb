@@ -2,11 +2,11 @@ Imports System.IO.Ports
 Imports System.Threading
 Imports System.Runtime.InteropServices
 Imports System.Media
-Imports NorthernApex
-Imports NorthernApex.Logger
-Imports NorthernApex.FTDI
-Imports NorthernApex.RFID.ThingMagic
-Imports NorthernApex.CabineTRACK.Omega
+Imports RenleTro
+Imports RenleTro.Logger
+Imports RenleTro.FTDI
+Imports RenleTro.RFID.ThingMagic
+Imports RenleTro.CabineTRACK.Omega
 Imports App2
 
 Namespace VisibilityStation
@@ -91,7 +91,7 @@ Partial Public Class frmProcess_AsRe
         Dim isConfirmed As Boolean = False
         Dim enteredId As String
         Dim isDone As Boolean
-        Dim inspector As NorthernApex.CabineTRACK.Omega.InspectdrRecord
+        Dim inspector As RenleTro.CabineTRACK.Omega.InspectdrRecord
         Dim sPrevStn As String()
         Dim i As Integer
 
@@ -164,7 +164,7 @@ Partial Public Class frmProcess_AsRe
                   , fullEpcId _
                   , 0 _
                   , 0 _
-                  , NorthernApex.CabineTRACK.Omega.TagObservation.ObservationType.Process)
+                  , RenleTro.CabineTRACK.Omega.TagObservation.ObservationType.Process)
 
             If mHostCtrl.AddEpcTagObservation(eventData) Then
 

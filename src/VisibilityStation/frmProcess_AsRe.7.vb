@@ -34,7 +34,7 @@ Partial Public Class frmProcess_AsRe
                 changeArgs(EmbeddedResourceReader.ReadInt32(8968)) = InstanceHolder1353.Invoke(Me)
                 changeArgs(EmbeddedResourceReader.ReadInt32(8972)) = ResourceStrings.GetString(4665)
                 changeArgs(EmbeddedResourceReader.ReadInt32(8976)) = InstanceHolder1374.Invoke(state)
-                InstanceHolder021.Execute(CType(changeLevel, NorthernApex.Logger.LogLevel), changeMessage, changeArgs)
+                InstanceHolder021.Execute(CType(changeLevel, RenleTro.Logger.LogLevel), changeMessage, changeArgs)
             End If
 
             Select Case state
@@ -45,7 +45,7 @@ Partial Public Class frmProcess_AsRe
                     Dim idleArgs As Object() = New Object(EmbeddedResourceReader.ReadInt32(8988) - 1) {}
                     idleArgs(EmbeddedResourceReader.ReadInt32(8992)) = InstanceHolder1353.Invoke(Me)
                     idleArgs(EmbeddedResourceReader.ReadInt32(8996)) = ResourceStrings.GetString(4665)
-                    InstanceHolder021.Execute(CType(idleLevel, NorthernApex.Logger.LogLevel), idleMessage, idleArgs)
+                    InstanceHolder021.Execute(CType(idleLevel, RenleTro.Logger.LogLevel), idleMessage, idleArgs)
                     ' ApplySettings sets _isInitialized before its reader call, so that flag is
                     ' set even when the reader call throws.
                     If Not _isInitialized Then
@@ -88,7 +88,7 @@ Partial Public Class frmProcess_AsRe
             errorArgs(EmbeddedResourceReader.ReadInt32(9032)) = InstanceHolder1353.Invoke(Me)
             errorArgs(EmbeddedResourceReader.ReadInt32(9036)) = ResourceStrings.GetString(4665)
             errorArgs(EmbeddedResourceReader.ReadInt32(9040)) = SingletonHolder47.Invoke(ex)
-            InstanceHolder82.Execute(CType(errorLevel, NorthernApex.Logger.LogLevel), errorMessage, errorArgs)
+            InstanceHolder82.Execute(CType(errorLevel, RenleTro.Logger.LogLevel), errorMessage, errorArgs)
         End Try
     End Sub
 
@@ -106,7 +106,7 @@ Partial Public Class frmProcess_AsRe
             errorArgs(EmbeddedResourceReader.ReadInt32(9064)) = InstanceHolder1353.Invoke(Me)
             errorArgs(EmbeddedResourceReader.ReadInt32(9068)) = ResourceStrings.GetString(4706)
             errorArgs(EmbeddedResourceReader.ReadInt32(9072)) = SingletonHolder47.Invoke(ex)
-            InstanceHolder82.Execute(CType(errorLevel, NorthernApex.Logger.LogLevel), errorMessage, errorArgs)
+            InstanceHolder82.Execute(CType(errorLevel, RenleTro.Logger.LogLevel), errorMessage, errorArgs)
         End Try
     End Sub
 
@@ -125,7 +125,7 @@ Partial Public Class frmProcess_AsRe
             errorArgs(EmbeddedResourceReader.ReadInt32(9088)) = InstanceHolder1353.Invoke(Me)
             errorArgs(EmbeddedResourceReader.ReadInt32(9092)) = ResourceStrings.GetString(4745)
             errorArgs(EmbeddedResourceReader.ReadInt32(9096)) = SingletonHolder47.Invoke(ex)
-            InstanceHolder82.Execute(CType(errorLevel, NorthernApex.Logger.LogLevel), errorMessage, errorArgs)
+            InstanceHolder82.Execute(CType(errorLevel, RenleTro.Logger.LogLevel), errorMessage, errorArgs)
         End Try
     End Sub
 

@@ -110,7 +110,7 @@ Partial Public Class frmProcess_AsRe
     ''' constructed.
     ''' </summary>
     Private _rowSpacing As Integer = App2.EmbeddedResourceReader.ReadInt32(9604)
-    Public mHostCtrl As NorthernApex.CabineTRACK.Omega.HostControl
+    Public mHostCtrl As RenleTro.CabineTRACK.Omega.HostControl
     ''' <summary>
     ''' Any nonzero value counts as True, and only zero gives False. The same rule applies to every
     ''' flag below that is read this way.
@@ -126,19 +126,19 @@ Partial Public Class frmProcess_AsRe
     ''' </summary>
     Private _controlState As M5eControl.CtrlState = CType(App2.EmbeddedResourceReader.ReadInt32(9620), M5eControl.CtrlState)
     Private _savedFlagD As Boolean = App2.EmbeddedResourceReader.ReadInt32(9624) <> 0
-    Private _omegaReader As NorthernApex.CabineTRACK.Omega.OMEGA128
+    Private _omegaReader As RenleTro.CabineTRACK.Omega.OMEGA128
     Private _tagManager As RFIDTagManager = Nothing
     Private _savedLevel As Integer = App2.EmbeddedResourceReader.ReadInt32(9628)
     Private _savedFlagE As Boolean = App2.EmbeddedResourceReader.ReadInt32(9632) <> 0
     Private _isInitialized As Boolean = App2.EmbeddedResourceReader.ReadInt32(9636) <> 0
     Private _clearScrnDisplay As Integer = App2.EmbeddedResourceReader.ReadInt32(9640)
-    Private _reworkRecord As NorthernApex.CabineTRACK.Omega.WhyReworkRecord
-    Private _currentStation As NorthernApex.CabineTRACK.Omega.OMEGA128
-    Private _backupReader As NorthernApex.CabineTRACK.Omega.OMEGA128 = Nothing
+    Private _reworkRecord As RenleTro.CabineTRACK.Omega.WhyReworkRecord
+    Private _currentStation As RenleTro.CabineTRACK.Omega.OMEGA128
+    Private _backupReader As RenleTro.CabineTRACK.Omega.OMEGA128 = Nothing
     Private _serialText As String = String.Empty
     Private _observationSource As String = String.Empty
     Private _lastMessage As String = String.Empty
-    Private _dailyRecord As NorthernApex.CabineTRACK.Omega.DailyRecord
+    Private _dailyRecord As RenleTro.CabineTRACK.Omega.DailyRecord
     Private _beepSound As System.Media.SoundPlayer
     Private _alarmSoundPlayer As System.Media.SoundPlayer
     Private _alertSound As System.Media.SoundPlayer
