@@ -175,10 +175,12 @@ Namespace VisibilityStation
 
 		Public Sub SendLabelFormat(ByVal LabelFormat As String)
 			Logger.Log(LogLevel.Verbose, "Printer Control Sending new label format")
+			Interlocked.Increment(mCurrentQueueCount)
 			mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.PrintLabel, LabelFormat))
 		End Sub
 
 		Public Sub CalibrateLabel()
+			Interlocked.Increment(mCurrentQueueCount)
 			mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.Calibrate))
 		End Sub
 
@@ -189,6 +191,19 @@ Namespace VisibilityStation
 
 
 		Private mCurrentQueueCount As Integer = 0
+
+		''' <summary>
+		''' Waits until every queued label and command has been handled; False when that takes
+		''' longer than Timeout_ms.
+		''' </summary>
+		Public Function WaitForIdle(ByVal Timeout_ms As Integer) As Boolean
+			Dim Waited As Stopwatch = Stopwatch.StartNew()
+			Do While GetQueueCount() > 0
+				If Waited.ElapsedMilliseconds > Timeout_ms Then Return False
+				Thread.Sleep(50)
+			Loop
+			Return True
+		End Function
 
 		Public Sub LoadDisplayList(ByVal pStation As Station)
 			Try
@@ -296,16 +311,17 @@ Namespace VisibilityStation
 						' as PrintingLabel, until another SetState call.
 						Do While Not mEventQueue.IsEmpty
 							ProcessEvent(mEventQueue.Dequeue())
+							Interlocked.Decrement(mCurrentQueueCount)
 						Loop
 
 						If IsConnected Then
 							If Timer.ElapsedMilliseconds > mTimerTimeoutMilliseconds Then
 								Timer.Reset()
 								Logger.Log(LogLevel.Verbose, "Printer Control checking the printer connection")
-								' GetIPAddress is used as a liveness probe. On failure the
-								' stopwatch is left reset, so after reconnecting, Timer.Start
+								' The host-status query is used as a liveness probe. On failure
+								' the stopwatch is left reset, so after reconnecting, Timer.Start
 								' counts the interval from zero.
-								If Not mPrinter.GetIPAddress(IPAddress) Then
+								If Not mPrinter.GetHostStatus(IPAddress) Then
 									SetState(CtrlState.Stopped)
 									DisconnectPrinter()
 								Else
@@ -339,7 +355,7 @@ Namespace VisibilityStation
 				Case CtrlEventId.Calibrate
 					SetState(CtrlState.Calibrating)
 					Dim CalibrateReply As String = Nothing
-					Dim CalibrateCommand As String = ""
+					Dim CalibrateCommand As String = "~JC"
 					Dim CalibrateStatus As Boolean = SendLabel(CalibrateCommand, CalibrateReply)
 
 				Case CtrlEventId.PrinterError
@@ -399,7 +415,7 @@ Namespace VisibilityStation
 				mPrinter.Disconnect()
 			End If
 			' 9100 is the usual raw TCP printing port.
-			Return mPrinter.Connect(IPAddress, 9100)
+			Return mPrinter.ConnectEthernet(IPAddress, 9100)
 		End Function
 
 		Private Function OpenConnection(ByVal PortName As String, ByVal BaudRate As Integer) As Boolean
@@ -411,7 +427,7 @@ Namespace VisibilityStation
 			End If
 			' The serial link always uses 8 data bits, no parity and one stop bit. SetCommPort
 			' keeps only the port name and baud rate.
-			Return mPrinter.Connect(PortName, BaudRate, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+			Return mPrinter.ConnectSerial(PortName, BaudRate, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
 		End Function
 
 		Private Sub DisconnectPrinter()
@@ -438,7 +454,7 @@ Namespace VisibilityStation
 				' also reported as False.
 				Retval = IsConnected
 				If Retval Then
-					Retval = mPrinter.Send(Command)
+					Retval = mPrinter.SendData(Command)
 				End If
 			Catch ex As Exception
 				Logger.Log(LogLevel.Warning, "Printer Control failed to send a command to the printer.  Reason: {0}", ex.Message)
@@ -452,7 +468,7 @@ Namespace VisibilityStation
 			Logger.Log(LogLevel.Verbose, "Printer Control sending: " & Command)
 			' True means the command was sent, not that a reply arrived within the 1000 ms read.
 			If SendCommand(Command) Then
-				Reply = mPrinter.ReadReply(1000)
+				Reply = mPrinter.GetReply(1000)
 				Return True
 			End If
 			Return False

@@ -112,6 +112,44 @@ Public Class ZebraComm
         Return (RenleTro.Str.IsNullOrEmpty(HostStatus) = False)
     End Function
 
+    ''' <summary>
+    ''' A status check: the printer must answer the host-status query (three replies). A paper-out or
+    ''' pause flag in the first reply is reported in ErrorMessage but still counts as an answer.
+    ''' </summary>
+    Private Shared Function CheckStatus(ByVal Printer As ZebraComm, ByRef ErrorMessage As String) As Boolean
+        Printer.ReplyQueue.Clear()
+        If Not Printer.SendData(RenleTro.Ascii.STX & "~HS" & RenleTro.Ascii.ETX) Then
+            ErrorMessage = "Printer status query could not be sent"
+            Return False
+        End If
+        Dim Replies = {Printer.GetReply(), Printer.GetReply(500), Printer.GetReply(500)}
+        If Replies(0) Is Nothing Then
+            ErrorMessage = "Printer did not answer the status query"
+            Return False
+        End If
+        Dim Flags = Replies(0).Split(","c)
+        If Flags.Length > 2 AndAlso (Flags(1) = "1" OrElse Flags(2) = "1") Then
+            ErrorMessage = If(Flags(1) = "1", "Printer is out of paper", "Printer is paused")
+        End If
+        Return True
+    End Function
+
+    Public Function GetIPAddress(ByRef IPAddress As String) As Boolean
+        IPAddress = Nothing
+        If IsConnected AndAlso TypeOf ConnectorInstance Is RenleTro.Communications.EthernetConnection Then
+            IPAddress = DirectCast(ConnectorInstance, RenleTro.Communications.EthernetConnection).IPAddress
+        End If
+        Return IPAddress IsNot Nothing
+    End Function
+
+    Public Function GetSerialCommPort(ByRef PortName As String) As Boolean
+        PortName = Nothing
+        If IsConnected AndAlso TypeOf ConnectorInstance Is RenleTro.Communications.SerialConnection Then
+            PortName = DirectCast(ConnectorInstance, RenleTro.Communications.SerialConnection).ComPort
+        End If
+        Return PortName IsNot Nothing
+    End Function
+
     Public Function GetConfig() As String
         Dim ConfigString As String = Nothing
         If Not IsConnected Then
