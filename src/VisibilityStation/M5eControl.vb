@@ -192,10 +192,26 @@ Public Class M5eControl
             End If
         End Set
     End Property
+    Protected mMinTxPower As Double = Double.MinValue
+    Protected mMaxTxPower As Double = Double.MaxValue
     ''' <summary>
-    ''' Clamps in place to the limits reported by the comm object.
+    ''' Station limits on the transmit power, within the reader's own.
+    ''' </summary>
+    Public WriteOnly Property MinTxPower As Double
+        Set(ByVal Value As Double)
+            mMinTxPower = Value
+        End Set
+    End Property
+    Public WriteOnly Property MaxTxPower As Double
+        Set(ByVal Value As Double)
+            mMaxTxPower = Value
+        End Set
+    End Property
+    ''' <summary>
+    ''' Clamps in place to the station limits, then to the limits reported by the comm object.
     ''' </summary>
     Private Sub ValidateTxPower(ByRef Value As Double)
+        Value = Math.Min(Math.Max(Value, mMinTxPower), mMaxTxPower)
         If Value < Me.MinTxPower_dBm Then
             Value = Me.MinTxPower_dBm
         ElseIf Value > Me.MaxTxPower_dBm Then
@@ -242,6 +258,16 @@ Public Class M5eControl
             End If
         End Set
     End Property
+
+    Public Enum ActivityState
+        IDLE
+    End Enum
+    ''' <summary>
+    ''' Sets the reader's indicator output (0, IDLE, is off). False when the reader is not connected.
+    ''' </summary>
+    Public Function SetIndicator(ByVal State As ActivityState) As Boolean
+        Return IsConnected AndAlso mMercuryComm.SetIndicator(CInt(State))
+    End Function
 
     Public Sub StartReadWithTID(ByVal Timeout_ms As Integer)
         mProcessTimeOut_ms = Timeout_ms
@@ -391,7 +417,7 @@ Public Class M5eControl
 
                 Dim s As Boolean = mPollReaderEvent.Set()   'start polling reader.
                 mIsIdle = False
-                RaiseEvent StatusChange(Me, CtrlState.Gen2Inventory)
+                RaiseEvent StatusChange(Me, CtrlState.ReadingTag)
                 ' One-shot timer, since the period is Infinite. Its callback only enqueues
                 ' ProcessTimeout, so the stop is handled on this thread.
                 Dim b As Boolean = mProcessTimeOutTimer.Change(mProcessTimeOut_ms, Timeout.Infinite)

@@ -265,6 +265,15 @@ Namespace RenleTro.RFID.ThingMagic
             Return Answer()
         End Function
 
+        Private mIndicator As Integer
+
+        ''' <summary>Sets the indicator (LED) output; 0 is off.</summary>
+        Public Function SetIndicator(value As Integer) As Boolean
+            If Not Answer() Then Return False
+            mIndicator = value
+            Return True
+        End Function
+
         Public Function Set_uBaudRate(baudRate As Integer) As Boolean
             Return Answer()
         End Function
