@@ -825,7 +825,7 @@ End Class
 
 Friend Class InstanceHolder125
     Public Shared Function Invoke(a As Object) As Object
-        Return a.IsReady
+        Return a.IsConnected
     End Function
 End Class
 

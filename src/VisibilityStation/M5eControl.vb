@@ -269,6 +269,45 @@ Public Class M5eControl
         Return IsConnected AndAlso mMercuryComm.SetIndicator(CInt(State))
     End Function
 
+    ''' <summary>
+    ''' Mode 1 starts reading until it is stopped and mode 0 stops it. False when the reader is not
+    ''' connected.
+    ''' </summary>
+    Public Function SetReadMode(ByVal Mode As Integer) As Boolean
+        If Not IsConnected Then Return False
+        If Mode = 0 Then
+            StopReadTag()
+        Else
+            StartReadTag(Timeout.Infinite)
+        End If
+        Return True
+    End Function
+    ''' <summary>
+    ''' Starts reading until it is stopped, each polled read listening ReadTime_ms.
+    ''' </summary>
+    Public Sub M5eRead(ByVal ReadTime_ms As Integer)
+        ReadTimeUS = ReadTime_ms * 1000
+        SetReadMode(1)
+    End Sub
+    Protected mReadTime_ms As UShort = 500
+    ''' <summary>
+    ''' How long each polled read listens for tags, in microseconds (whole milliseconds are kept).
+    ''' </summary>
+    Public WriteOnly Property ReadTimeUS As Integer
+        Set(ByVal Value As Integer)
+            mReadTime_ms = CUShort(Math.Min(UShort.MaxValue, Math.Max(1, Value \ 1000)))
+        End Set
+    End Property
+    ''' <summary>
+    ''' The baud rate tried first when connecting.
+    ''' </summary>
+    Public WriteOnly Property BaudRate As Integer
+        Set(ByVal Value As Integer)
+            BaudRateList.Remove(Value)
+            BaudRateList.Insert(0, Value)
+        End Set
+    End Property
+
     Public Sub StartReadWithTID(ByVal Timeout_ms As Integer)
         mProcessTimeOut_ms = Timeout_ms
         mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.ReadTagWithTID))
@@ -383,7 +422,7 @@ Public Class M5eControl
                         ' mPollReaderEvent stays set until it is reset, so while polling every
                         ' pass reads once and raises RFIDTagsRead.
                         Case 3    'poll reader event
-                            PerformTagRead(1)
+                            PerformTagRead(1, mReadTime_ms)
 
                         ' Nothing was signalled within mWakeupInterval, so the temperature query
                         ' serves as a health check. On failure the link is dropped so the next

@@ -127,5 +127,22 @@ Public Class RFIDTagManager
         Return result
     End Function
 
+    ''' <summary>
+    ''' Registers a read of the tag and returns how many times it has been read: 1 for a new tag or
+    ''' one whose record has expired, then 2, 3 and so on for repeated reads within the timeout.
+    ''' </summary>
+    Public Function GetReadCount(TagId As String) As Integer
+        SyncLock (Me.mTimeoutLockObj)
+            Dim record As TagRecord = Nothing
+            If Me.mTagTimeoutRegister.TryGetValue(TagId, record) AndAlso Not record.IsExpired(Me.TagTimeout_ms) Then
+                record.Update()
+            Else
+                record = New TagRecord(TagId)
+                Me.mTagTimeoutRegister(TagId) = record
+            End If
+            Return record.ReadCount
+        End SyncLock
+    End Function
+
 End Class
 End Namespace

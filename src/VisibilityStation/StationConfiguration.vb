@@ -29,6 +29,15 @@ Public Class StationConfiguration
 	Private Const DEFAULT_LICENSE_KEY As String = ""
 	Public Const ROOT_DRIVE_NAME As String = "/var/lib/VisibilityStation/"
 	Public Const STATION_CFG_FILE_NAME_XML As String = "VisibilityStation.config.xml"
+	Private Const DEFAULT_PASSWORD As String = ""
+	Private Const DEFAULT_USER_NAME As String = ""
+	Private Const DEFAULT_STATION_NAME As String = "Station"
+	Private Const DEFAULT_IS_RFID As Boolean = True
+	Private Const DEFAULT_MAX_TX_DBM As Double = 31.5
+	Private Const DEFAULT_MIN_TX_DBM As Double = 5.0
+	Private Const DEFAULT_TRAQ_DEVICE_CAL_ON_STARTUP As Integer = 0
+	Private Const DEFAULT_BAUD_RATE As Integer = 115200
+	Private Const DEFAULT_READ_TIME_US As Integer = 500000
 
 #End Region ' Private Constants
 
@@ -45,6 +54,15 @@ Public Class StationConfiguration
 	Private _RunStationAsReWMJ As Boolean
 	Private _ActivationKey As String
 	Private _LicenseKey As String
+	Private _Password As String
+	Private _UserName As String
+	Private _StationName As String
+	Private _IsRFID As Boolean
+	Private _MaxTxDbmValue As Double
+	Private _MinTxDbmValue As Double
+	Private _TraqDeviceCalOnStartup As Integer
+	Private _BaudRate As Integer
+	Private _ReadTimeUS As Integer
 
 #End Region ' Private Members
 
@@ -138,6 +156,86 @@ Public Class StationConfiguration
 			Me._LicenseKey = value
 		End Set
 	End Property
+	Public Property Password() As String
+		Get
+			Return Me._Password
+		End Get
+		Set(value As String)
+			Me._Password = value
+		End Set
+	End Property
+	Public Property UserName() As String
+		Get
+			Return Me._UserName
+		End Get
+		Set(value As String)
+			Me._UserName = value
+		End Set
+	End Property
+	Public Property StationName() As String
+		Get
+			Return Me._StationName
+		End Get
+		Set(value As String)
+			Me._StationName = value
+		End Set
+	End Property
+	Public Property IsRFID() As Boolean
+		Get
+			Return Me._IsRFID
+		End Get
+		Set(value As Boolean)
+			Me._IsRFID = value
+		End Set
+	End Property
+	Public Property MaxTxDbmValue() As Double
+		Get
+			Return Me._MaxTxDbmValue
+		End Get
+		Set(value As Double)
+			Me._MaxTxDbmValue = value
+		End Set
+	End Property
+	Public Property MinTxDbmValue() As Double
+		Get
+			Return Me._MinTxDbmValue
+		End Get
+		Set(value As Double)
+			Me._MinTxDbmValue = value
+		End Set
+	End Property
+	Public Property TraqDeviceCalOnStartup() As Integer
+		Get
+			Return Me._TraqDeviceCalOnStartup
+		End Get
+		Set(value As Integer)
+			Me._TraqDeviceCalOnStartup = value
+		End Set
+	End Property
+	Public Property BaudRate() As Integer
+		Get
+			Return Me._BaudRate
+		End Get
+		Set(value As Integer)
+			Me._BaudRate = value
+		End Set
+	End Property
+	Public Property ReadTimeUS() As Integer
+		Get
+			Return Me._ReadTimeUS
+		End Get
+		Set(value As Integer)
+			Me._ReadTimeUS = value
+		End Set
+	End Property
+	''' <summary>
+	''' The host as "address:port", the form the host clients take.
+	''' </summary>
+	Public ReadOnly Property HostAddress() As String
+		Get
+			Return Me._HostIPAdrs & ":" & Me._HostPort
+		End Get
+	End Property
 
 #End Region ' Properties
 
@@ -159,6 +257,15 @@ Public Class StationConfiguration
 		Me._RunStationAsReWMJ = DEFAULT_IS_REWMJ
 		Me._ActivationKey = DEFAULT_ACTIVATION_KEY
 		Me._LicenseKey = DEFAULT_LICENSE_KEY
+		Me._Password = DEFAULT_PASSWORD
+		Me._UserName = DEFAULT_USER_NAME
+		Me._StationName = DEFAULT_STATION_NAME
+		Me._IsRFID = DEFAULT_IS_RFID
+		Me._MaxTxDbmValue = DEFAULT_MAX_TX_DBM
+		Me._MinTxDbmValue = DEFAULT_MIN_TX_DBM
+		Me._TraqDeviceCalOnStartup = DEFAULT_TRAQ_DEVICE_CAL_ON_STARTUP
+		Me._BaudRate = DEFAULT_BAUD_RATE
+		Me._ReadTimeUS = DEFAULT_READ_TIME_US
 	End Sub
 	''' <summary>
 	''' Called when the base class needs a provider. It binds this type to an XML file in

@@ -3,6 +3,7 @@ Public Class TagRecord
     Private _EPC As String
     Private _FirstSeen As Date
     Private _LastSeen As Date
+    Private _ReadCount As Integer = 1
 
     Public Sub New(ByVal TagId As String)
         _EPC = TagId
@@ -13,7 +14,17 @@ Public Class TagRecord
 
     Public Sub Update()
         _LastSeen = Date.Now
+        _ReadCount += 1
     End Sub
+
+    ''' <summary>
+    ''' Reads since the record was created: 1 at first, one more for each Update.
+    ''' </summary>
+    Public ReadOnly Property ReadCount As Integer
+        Get
+            Return _ReadCount
+        End Get
+    End Property
 
     Public Function IsExpired(Timeout_ms As Integer) As Boolean
         ' Strictly greater, so a tag aged exactly Timeout_ms is still live. Date.Now is local

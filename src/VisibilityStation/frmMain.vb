@@ -168,6 +168,18 @@ Public Class frmMain
 
 #Region " RFID Reader Event handlers "
 #Region " ThingMagic Reader API "
+    ''' <summary>
+    ''' With the RFID option on, takes the serial number of the first USB reader; with it off,
+    ''' forgets the reader.
+    ''' </summary>
+    Private Sub InitUSBReader()
+        If App.Configuration.IsRFID Then
+            M5eControl.DetectUSBReader(m_strSerialNumber)
+        Else
+            m_strSerialNumber = String.Empty
+        End If
+    End Sub
+
     Private Sub FindReaderSerialNumber()
         Try
             Dim devices As List(Of RenleTro.FTDI.FTDI.DeviceInfo) = Nothing
@@ -191,7 +203,7 @@ Public Class frmMain
         Try
             If m5e IsNot Nothing Then
                 If (m5e.IsConnected) Then     ' make sure we are disconnected from all readers
-                    m5e.Disconnect()
+                    m5e.Disable(1000)
                 End If
 
                 Thread.Sleep(500)
@@ -218,9 +230,9 @@ Public Class frmMain
                 m5e.SerialNumber = m_strSerialNumber
             End If
 
-            m5e.Power = App.Configuration.ReaderPower
+            m5e.TxPower = App.Configuration.RG900_TxPower_dBm
             m5e.Antenna = RenleTro.RFID.ThingMagic.Antennas.Antenna1
-            m5e.Connect()
+            m5e.StartMonitoring()
 
         Catch ex As Exception
             Log.Write(LogLevel.Error, "{0}.{1}: {2}", Me.Text, "Init5eReader", ex.Message)
@@ -244,7 +256,7 @@ Public Class frmMain
 
                 If m5e.IsConnected Then
                     Thread.Sleep(500)
-                    m5e.Disconnect()
+                    m5e.Disable(1000)
                 End If
 
                 m5e = Nothing
@@ -258,7 +270,7 @@ Public Class frmMain
         Try
             AddHandler m5e.ConnectionStatusChanged, AddressOf m5e_ConnectionStatusChanged
             AddHandler m5e.RFIDTagsRead, AddressOf m5e_TagsRead
-            AddHandler m5e.StatusChanged, AddressOf m5e_StatusChanged
+            AddHandler m5e.StatusChange, AddressOf m5e_StatusChanged
         Catch ex As Exception
             Log.Write(LogLevel.Error, "{0}.{1}: {2}", Me.Text, "UpdateReaderUI", ex.Message)
         End Try
@@ -268,7 +280,7 @@ Public Class frmMain
         Try
             RemoveHandler m5e.ConnectionStatusChanged, AddressOf m5e_ConnectionStatusChanged
             RemoveHandler m5e.RFIDTagsRead, AddressOf m5e_TagsRead
-            RemoveHandler m5e.StatusChanged, AddressOf m5e_StatusChanged
+            RemoveHandler m5e.StatusChange, AddressOf m5e_StatusChanged
         Catch ex As Exception
             Log.Write(LogLevel.Error, "{0}.{1}: {2}", Me.Text, "DestroyReaderUI", ex.Message)
         End Try
@@ -372,7 +384,7 @@ Public Class frmMain
 
     Private Sub Stop5eRead()
         Try
-            m5e.M5eStopAsyncRead()
+            m5e.StopReadTag()
             FlashTimer.Enabled = False
             ReaderStatusLabel.ForeColor = Color.Gray
         Catch ex As Exception
@@ -510,16 +522,16 @@ Public Class frmMain
                 If m5e.IsConnected Then
                     ' A reader whose serial number or power differs from the configuration is
                     ' disconnected so that it is set up again.
-                    If String.Compare(m5e.SerialNumber, App.Configuration.ReaderSerialNumber, True) <> 0 OrElse m5e.Power <> App.Configuration.ReaderPower Then
+                    If String.Compare(m5e.SerialNumber, App.Configuration.RG900_SerialNumber, True) <> 0 OrElse m5e.TxPower <> App.Configuration.RG900_TxPower_dBm Then
                         ' reset the reader when its settings changed
-                        m5e.Disconnect()
+                        m5e.Disable(1000)
                     End If
                 End If
 
                 If Not m5e.IsConnected Then
                     FindReaderSerialNumber()
-                    m5e.SerialNumber = App.Configuration.ReaderSerialNumber
-                    m5e.Power = App.Configuration.ReaderPower
+                    m5e.SerialNumber = App.Configuration.RG900_SerialNumber
+                    m5e.TxPower = App.Configuration.RG900_TxPower_dBm
                     ' Init5eReader builds a new M5eControl. The connection it makes uses
                     ' m_strSerialNumber and App.Configuration.ReaderPower.
                     Init5eReader()

@@ -96,7 +96,7 @@ Public Class frmMain_OLD
             If Not String.IsNullOrEmpty(mstrADevicePortID) Then
                 ' The FTDI serial is stored as the device serial number; when no reader is found,
                 ' the saved value is left as it was.
-                App.Configuration.DeviceSerialNumber = mstrADevicePortID
+                App.Configuration.RG900_SerialNumber = mstrADevicePortID
                 App.Configuration.Write()
             End If
 
@@ -131,7 +131,7 @@ Public Class frmMain_OLD
 
     Private Sub StartMonitoring()
         Dim strStationID As String
-        Dim uriHost As Uri = New Uri("http://" & App.Configuration.CABHostURL & "/")
+        Dim uriHost As Uri = New Uri("http://" & App.Configuration.HostAddress & "/")
 
         ' The station ID joins the FTDI serial and the reader module serial, e.g. "FT01" and
         ' "5678" give "FT01-5678". The module serial is read in the reader connect handler before
@@ -140,7 +140,7 @@ Public Class frmMain_OLD
 
         'Create the host control object
         If [Shared].Host Is Nothing Then
-            [Shared].Host = HostControlFactory.CreateHostControlREST(App.Configuration.CABHostURL, App.Configuration.UserName, strStationID)
+            [Shared].Host = HostControlFactory.CreateHostControlREST(App.Configuration.HostAddress, App.Configuration.UserName, strStationID)
         End If
 
         'Set callback event procedure for HostStatusChanged
@@ -294,13 +294,13 @@ Public Class frmMain_OLD
             End If
 
             If mstrADevicePortID <> String.Empty Then
-                mM5eControl.DeviceSerialNumber = mstrADevicePortID
+                mM5eControl.SerialNumber = mstrADevicePortID
             End If
 
             'Match settings in App.Config File.
             mM5eControl.MaxTxPower = App.Configuration.MaxTxDbmValue
             mM5eControl.MinTxPower = App.Configuration.MinTxDbmValue
-            mM5eControl.UseAntenna = Antennas.Antenna1
+            mM5eControl.Antenna = Antennas.Antenna1
 
             mM5eControl.StartMonitoring()
 
@@ -343,7 +343,7 @@ Public Class frmMain_OLD
         Try
 
             ' Attach to the M6e's connection status changed event.
-            mM5eControl.AddConnectionStatusChangedHandler(New M5eControl.ConnectionStatusChangedDelegate(AddressOf Me.harrModule1_ConnectionStatusChanged))
+            AddHandler mM5eControl.ConnectionStatusChanged, New M5eControl.ConnectionStatusChangedDelegate(AddressOf Me.harrModule1_ConnectionStatusChanged)
 
         Catch ex As Exception
             Logger.Write(LogLevel.Unhandled, "The following error occurred in {0}.{1}(): {2}", New Object() {Me.Name, "SetUpDevice", ex.Message})
@@ -359,7 +359,7 @@ Public Class frmMain_OLD
         Try
 
             'Detaching Handlers
-            mM5eControl.RemoveConnectionStatusChangedHandler(New M5eControl.ConnectionStatusChangedDelegate(AddressOf Me.harrModule1_ConnectionStatusChanged))
+            RemoveHandler mM5eControl.ConnectionStatusChanged, New M5eControl.ConnectionStatusChangedDelegate(AddressOf Me.harrModule1_ConnectionStatusChanged)
 
         Catch ex As Exception
             Logger.Write(LogLevel.Unhandled, "The following error occurred in {0}.{1}(): {2}", New Object() {Me.Name, "StopMonitoringDevice", ex.Message})
@@ -382,7 +382,7 @@ Public Class frmMain_OLD
             If connected = True Then
                 ' The module serial must be stored before StartMonitoring, which builds the
                 ' station ID from it.
-                mstrADeviceSerialNumber = mM5eControl.ModuleSerialNumber
+                mstrADeviceSerialNumber = mM5eControl.M5eSerialNumber
                 ' Host monitoring starts only when there is no host or it is not enabled, so
                 ' repeated connect events do not restart it.
                 If [Shared].Host Is Nothing OrElse Not [Shared].Host.IsEnabled Then
@@ -417,9 +417,9 @@ Public Class frmMain_OLD
 
         frmLogOn1 = New frmLogOn
         Try
-            frmLogOn1.StationNo = mintStationNumber
-            frmLogOn1.HostCtrl = [Shared].Host
-            frmLogOn1.UserId = "LogOn"
+            frmLogOn1.PrevStationNbr = If(mintStationNumber = 0, -1, mintStationNumber)
+            frmLogOn1.HostControl = [Shared].Host
+            frmLogOn1.LogOnType = "LogOn"
 
             'Now open the frmLogOn Form
             frmLogOn1.ShowDialog()
@@ -453,7 +453,7 @@ Public Class frmMain_OLD
         Logger.Close()
 
         ' Change log level if development mode enabled.
-        If (App.Configuration.LocalAndNoHostDevelopmentMode) Then
+        If (App.Configuration.VerboseLoggingEnabled) Then
             level = LogLevel.Debug
         End If
 
@@ -514,14 +514,14 @@ Public Class frmMain_OLD
         [Shared].Host.RemoveConnectionStatusChangedHandler(New HostControl.ConnectionStatusChangedDelegate(AddressOf Me.HostControl_ConnectionChanged))
 
         ' HostEnabled selects which process screen is shown.
-        If App.Configuration.HostEnabled Then
+        If App.Configuration.RunStationAsReWMJ Then
 
             'Open Process Form
             Dim ProcessForm As frmProcess_AsRe = New frmProcess_AsRe
             Try
                 'Set HostCtrl object
                 ProcessForm.mHostCtrl = [Shared].Host
-                ProcessForm.RetryCount = [Shared].RetryCount
+                ProcessForm.ClearScrnDisplay = [Shared].RetryCount
 
                 'Showing process form
                 ProcessForm.ShowDialog()
@@ -538,7 +538,7 @@ Public Class frmMain_OLD
             Try
                 'Set HostCtrl object
                 ProcessForm.mHostCtrl = [Shared].Host
-                ProcessForm.RetryCount = [Shared].RetryCount
+                ProcessForm.ClearScrnDisplay = [Shared].RetryCount
 
                 'Showing process form
                 ProcessForm.ShowDialog()
@@ -567,8 +567,8 @@ Public Class frmMain_OLD
 
             ' These values are taken before the options dialog so changes made there can be
             ' detected.
-            blnDevelopmentMode = App.Configuration.LocalAndNoHostDevelopmentMode
-            strHostURL = App.Configuration.CABHostURL
+            blnDevelopmentMode = App.Configuration.VerboseLoggingEnabled
+            strHostURL = App.Configuration.HostAddress
 
             frmOptions1 = New frmOptions(True)
             Try
@@ -582,19 +582,19 @@ Public Class frmMain_OLD
             End Try
 
             'Reopen the log if the development mode changed
-            If blnDevelopmentMode <> App.Configuration.LocalAndNoHostDevelopmentMode Then
+            If blnDevelopmentMode <> App.Configuration.VerboseLoggingEnabled Then
                 ' The log is closed before it is reopened at the new level.
                 Logger.Close()
-                If App.Configuration.LocalAndNoHostDevelopmentMode Then
+                If App.Configuration.VerboseLoggingEnabled Then
                     Logger.Open(New LoggerSettings(LogLevel.Debug))
                 Else
                     Logger.Open(New LoggerSettings(LogLevel.Warning))
                 End If
-                Logger.Write(LogLevel.Information, "Debug level logging is {0}.", New Object() {If(App.Configuration.LocalAndNoHostDevelopmentMode, "ON", "OFF")})
+                Logger.Write(LogLevel.Information, "Debug level logging is {0}.", New Object() {If(App.Configuration.VerboseLoggingEnabled, "ON", "OFF")})
             End If
 
             'Restart the host monitoring if the host changed
-            If App.Configuration.CABHostURL <> strHostURL Then
+            If App.Configuration.HostAddress <> strHostURL Then
                 ' The host is disabled and its options reset before deciding whether to tear it
                 ' down.
                 [Shared].Host.Disable(1000)

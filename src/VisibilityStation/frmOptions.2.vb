@@ -89,9 +89,9 @@ Partial Public Class frmOptions
         ' The stored admin password is a hash, so the entered current password is hashed before
         ' comparing. A wrong current password or a mismatched confirmation leaves the setting
         ' unchanged.
-        If PasswordHasher.HashPassword(ApiKeyTextBox.Text) = App.Configuration.AdminPassword Then
+        If PasswordHasher.HashPassword(ApiKeyTextBox.Text) = App.Configuration.Password Then
             If NewValueTextBox.Text = ConfirmValueTextBox.Text Then
-                App.Configuration.AdminPassword = PasswordHasher.HashPassword(NewValueTextBox.Text)
+                App.Configuration.Password = PasswordHasher.HashPassword(NewValueTextBox.Text)
                 Dim locSaved As Boolean = App.Configuration.Write()
                 ' The password fields are cleared once the new hash has been stored.
                 ApiKeyTextBox.Text = Nothing
@@ -119,7 +119,7 @@ Partial Public Class frmOptions
             ' The reader connection is closed on both OK and Cancel before the reference is
             ' dropped.
             If mReaderLicChk IsNot Nothing AndAlso mReaderLicChk.IsConnected Then
-                Call mReaderLicChk.Disconnect()
+                Call mReaderLicChk.Disable(1000)
             End If
             mReaderLicChk = Nothing
         End If
@@ -130,7 +130,7 @@ Partial Public Class frmOptions
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         If mReaderLicChk IsNot Nothing Then
             If mReaderLicChk.IsConnected Then
-                Call mReaderLicChk.Disconnect()
+                Call mReaderLicChk.Disable(1000)
             End If
         End If
         mReaderLicChk = Nothing
@@ -153,15 +153,15 @@ Partial Public Class frmOptions
     ''' </summary>
     Private Sub LoadSettingsIntoControls()
 
-        Me._formValidator.AddTextBoxStringValidation(LanguageTextBox, App.Configuration.Language)
-        AutoConnectCheckBox.Checked = App.Configuration.AutoConnect
-        AutoHideCheckBox.Checked = App.Configuration.AutoHide
+        Me._formValidator.AddTextBoxStringValidation(LanguageTextBox, App.Configuration.HostIPAdrs)
+        AutoConnectCheckBox.Checked = App.Configuration.VerboseLoggingEnabled
+        AutoHideCheckBox.Checked = App.Configuration.RunStationAsReWMJ
         ' FindStringExact returns -1 when the saved serial number is not among the listed devices,
         ' which clears the selection.
-        ColorComboBox.SelectedIndex = ColorComboBox.FindStringExact(App.Configuration.ReaderSerialNumber)
+        ColorComboBox.SelectedIndex = ColorComboBox.FindStringExact(App.Configuration.RG900_SerialNumber)
         ' The host timeout is accepted only as an integer from 1 to 1000000.
-        Me._formValidator.AddTextBoxIntegerValidation(HostTextBox, App.Configuration.HostTimeout, 1.0, 1000000.0, 0, False, True)
-        ShowWarningsCheckBox.Checked = App.Configuration.ShowWarnings
+        Me._formValidator.AddTextBoxIntegerValidation(HostTextBox, App.Configuration.RG900_TxPower_dBm, 1.0, 1000000.0, 0, False, True)
+        ShowWarningsCheckBox.Checked = App.Configuration.UseMultiAntenna
 
     End Sub
 
@@ -171,8 +171,8 @@ Partial Public Class frmOptions
     Private Sub LoadServerSettings()
 
         Try
-            IntervalTextBox.Text = App.Configuration.ServerInterval
-            ConfigValueTextBox.Text = App.Configuration.ServerValue
+            IntervalTextBox.Text = App.Configuration.ActivationKey
+            ConfigValueTextBox.Text = App.Configuration.LicenseKey
 
         Catch generalException As Exception
             ' A failure reading the server values is reported to the user instead of being thrown.
@@ -215,13 +215,13 @@ Partial Public Class frmOptions
     ''' </summary>
     Private Sub SaveSettings()
 
-        App.Configuration.Language = LanguageTextBox.Text
-        App.Configuration.AutoConnect = AutoConnectCheckBox.Checked
-        App.Configuration.AutoHide = AutoHideCheckBox.Checked
-        App.Configuration.ReaderSerialNumber = ColorComboBox.Text
+        App.Configuration.HostIPAdrs = LanguageTextBox.Text
+        App.Configuration.VerboseLoggingEnabled = AutoConnectCheckBox.Checked
+        App.Configuration.RunStationAsReWMJ = AutoHideCheckBox.Checked
+        App.Configuration.RG900_SerialNumber = ColorComboBox.Text
         ' CInt depends on ValidateInputs having already accepted this text as an integer in range.
-        App.Configuration.HostTimeout = CInt(HostTextBox.Text)
-        App.Configuration.ShowWarnings = ShowWarningsCheckBox.Checked
+        App.Configuration.RG900_TxPower_dBm = CInt(HostTextBox.Text)
+        App.Configuration.UseMultiAntenna = ShowWarningsCheckBox.Checked
         App.Configuration.Write()
 
     End Sub

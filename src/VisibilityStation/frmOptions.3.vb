@@ -73,29 +73,29 @@ Partial Public Class frmOptions
 
     Private Sub ApplyOptionsAndConnect(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            ' Blank or whitespace-only input keeps the saved port; otherwise the untrimmed text is
+            ' Blank or whitespace-only input keeps the saved key; otherwise the untrimmed text is
             ' stored and written.
             If ConfigValueTextBox.Text.Trim() <> "" Then
-                App.Configuration.ReaderPort = ConfigValueTextBox.Text
+                App.Configuration.LicenseKey = ConfigValueTextBox.Text
                 App.Configuration.Write()
             End If
-            ' The old reader is closed and released before a new one is made for the saved port,
+            ' The old reader is closed and released before a new one is made for the saved reader,
             ' so this method never leaves two controls open on it.
             If Not mReaderLicChk Is Nothing Then
-                If mReaderLicChk.IsOpen Then
-                    mReaderLicChk.Close()
+                If mReaderLicChk.IsConnected Then
+                    mReaderLicChk.Disable(1000)
                 End If
                 System.Threading.Thread.Sleep(App2.EmbeddedResourceReader.ReadInt32(5628))
                 mReaderLicChk = Nothing
             End If
 
             'open reader and verify license
-            mReaderLicChk = New M5eControl(App.Configuration.ReaderPort)
+            mReaderLicChk = New M5eControl(App.Configuration.RG900_SerialNumber)
             System.Threading.Thread.Sleep(App2.EmbeddedResourceReader.ReadInt32(5632))
 
-            mReaderLicChk.SetAntennas(CType(App2.EmbeddedResourceReader.ReadInt32(5636), Antennas))
-            mReaderLicChk.Open()
-            mReaderLicChk.IsLicensed()
+            mReaderLicChk.Antenna = CType(App2.EmbeddedResourceReader.ReadInt32(5636), Antennas)
+            mReaderLicChk.StartMonitoring()
+            Dim licensed As Boolean = mReaderLicChk.IsLicensed
         Catch ex As Exception
             'no feedback to user here
         End Try

@@ -21,7 +21,7 @@ Partial Public Class frmProcess
             SetLoggingLevel()
 
             'initialize the tag manager and display
-            _tagManager = RFIDTagManager.GetInstance(3)
+            _tagManager = New RFIDTagManager(3)
             UpdateVisibilityReadings()
 
             InitializeForm()
@@ -46,11 +46,17 @@ Partial Public Class frmProcess
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Legacy layer-2 switch start-up: this station has no legacy switch to set up.
+    ''' </summary>
+    Private Sub InitLegacySwitch()
+    End Sub
+
     Public Sub SetLoggingLevel()
         Dim lvl As LogLevel = LogLevel.Info
 
         Logger.Info()
-        If VisibilityStation.App.Configuration.VerboseLogging Then
+        If VisibilityStation.App.Configuration.VerboseLoggingEnabled Then
             ' Verbose logging raises the level from Info to All.
             lvl = LogLevel.All
         End If

@@ -38,7 +38,7 @@ Partial Public Class frmProcess
                     ' display.
                     Try
                         ' make sure the tag manager agrees
-                        _tagManager.ValidateByEPC(epc)
+                        _tagManager.Remove(epc)
                     Catch ex As Exception
                         Logger.Log(Logger.LogLevel.Error, LocalizedStrings.ERR_TagEPC, epc)
                     End Try
@@ -159,9 +159,9 @@ Partial Public Class frmProcess
 
             If _reader IsNot Nothing Then
 
-                If Me._reader.IsInitialized Then
+                If Me._reader.IsConnected Then
 
-                    Me._reader.UnInitializeDevice()
+                    Me._reader.Disable(1000)
 
                 End If
 
@@ -172,11 +172,11 @@ Partial Public Class frmProcess
 			End If
 
 
-            _reader = M5eControl.CreateInstance()
+            _reader = New M5eControl()
 
             SubscribeEvents()
 
-            If Me._reader.IsInitialized Then
+            If Me._reader.IsConnected Then
 
                 If Me._reader.SetReadMode(1) Then
 
@@ -194,7 +194,7 @@ Partial Public Class frmProcess
 
 				' Settings are applied before InitializeDevice. An empty serial leaves the
 				' instance's own value unchanged.
-				Me._reader.DeviceSerialNumber = _statusText
+				Me._reader.SerialNumber = _statusText
 
 			End If
 
@@ -202,7 +202,7 @@ Partial Public Class frmProcess
 			Me._reader.ReadTimeUS = App.Configuration.ReadTimeUS
 			Me._reader.Antenna = RenleTro.RFID.ThingMagic.Antennas.Antenna1
 
-			Me._reader.InitializeDevice()
+			Me._reader.StartMonitoring()
 
 		Catch ex As Exception
 
@@ -216,7 +216,7 @@ Partial Public Class frmProcess
 
 		Try
 
-			If _readerState = M5eControl.CtrlState.Running Then
+			If _readerState = M5eControl.CtrlState.ReadingTag Then
 
 				InitializeView()
 
@@ -226,7 +226,7 @@ Partial Public Class frmProcess
 
 			If _reader IsNot Nothing Then
 
-				If Me._reader.IsInitialized Then
+				If Me._reader.IsConnected Then
 
 					' Read mode is turned off before uninitializing. IsInitialized is checked
 					' again because SetReadMode may change it.
@@ -234,10 +234,10 @@ Partial Public Class frmProcess
 
 				End If
 
-				If Me._reader.IsInitialized Then
+				If Me._reader.IsConnected Then
 
 					Threading.Thread.Sleep(500)
-					Me._reader.UnInitializeDevice()
+					Me._reader.Disable(1000)
 
 				End If
 

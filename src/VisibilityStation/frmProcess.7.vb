@@ -14,8 +14,8 @@ Partial Public Class frmProcess
         Try
             ' Setup event handlers for the RFID reader
             AddHandler _reader.ConnectionStatusChanged, AddressOf OnConnectionStatusChanged
-            AddHandler _reader.TagsRead, AddressOf HandleTagsRead
-            AddHandler _reader.StatusChanged, AddressOf OnStatusChanged
+            AddHandler _reader.RFIDTagsRead, AddressOf HandleTagsRead
+            AddHandler _reader.StatusChange, AddressOf OnStatusChanged
         Catch ex As Exception
             LogError("Failure in " & Me.ToString & ". " & ex.ToString)
         End Try
@@ -25,8 +25,8 @@ Partial Public Class frmProcess
         Try
             ' Remove event handlers for the RFID reader
             RemoveHandler _reader.ConnectionStatusChanged, AddressOf OnConnectionStatusChanged
-            RemoveHandler _reader.TagsRead, AddressOf HandleTagsRead
-            RemoveHandler _reader.StatusChanged, AddressOf OnStatusChanged
+            RemoveHandler _reader.RFIDTagsRead, AddressOf HandleTagsRead
+            RemoveHandler _reader.StatusChange, AddressOf OnStatusChanged
         Catch ex As Exception
             LogError("Failure in " & Me.ToString & ". " & ex.ToString)
         End Try
@@ -88,8 +88,8 @@ Partial Public Class frmProcess
                             FindDeviceSerialNumber()
                             ' A port that is already set is kept. The status text only fills in a
                             ' blank port.
-                            If _reader.Port Is Nothing OrElse String.IsNullOrEmpty(_reader.Port.Trim()) Then
-                                _reader.Port = _statusText
+                            If _reader.SerialNumber Is Nothing OrElse String.IsNullOrEmpty(_reader.SerialNumber.Trim()) Then
+                                _reader.SerialNumber = _statusText
                             End If
                         End If
                         DisconnectReader()
@@ -119,7 +119,7 @@ Partial Public Class frmProcess
     Private Sub ApplyAntennaSetting()
         Try
             If Not (_readerState = M5eControl.CtrlState.Idle) Then
-                _reader.SetLightState(M5eControl.ActivityState.IDLE)
+                _reader.SetIndicator(M5eControl.ActivityState.IDLE)
             End If
         Catch ex As Exception
             LogError("Failure in " & Me.ToString & ". " & ex.ToString)
@@ -128,7 +128,7 @@ Partial Public Class frmProcess
 
     Private Sub InitializeView()
         Try
-            _reader.Initialize()
+            _reader.StopReadTag()
             ' The timer stays off until the reader reports its first state.
             RefreshTimer.Enabled = False
             StatusLabelSecondary.ForeColor = SystemColors.ControlText

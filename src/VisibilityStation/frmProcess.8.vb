@@ -116,6 +116,62 @@ Partial Public Class frmProcess
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The Omega128 record of a tag by its UID, the EPC in hex; Nothing when the tag is not an
+    ''' Omega128 tag.
+    ''' </summary>
+    Private Function GetOmegaRecordByUID(ByVal UID As String) As OMEGA128
+        Dim epc(UID.Length \ 2 - 1) As Byte
+        For i As Integer = 0 To epc.Length - 1
+            epc(i) = Convert.ToByte(UID.Substring(i * 2, 2), 16)
+        Next
+        Return OMEGA128.Parse(epc)
+    End Function
+
+    ''' <summary>
+    ''' Plays a sound file from the sound folder; a missing file or sound device is only logged.
+    ''' </summary>
+    Private Sub PlaySound(ByVal FileName As String)
+        Try
+            _soundPlayer = New System.Media.SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetLogRoot(), FileName))
+            _soundPlayer.Play()
+        Catch ex As Exception
+            LogEntry(LogLevel.Warning, "Sound not played.", LogToArgument(Me), FileName, LogExceptionToArgument(ex))
+        End Try
+    End Sub
+
+    Private Sub PlaySavedSound()
+        PlaySound(My.Resources.RFIDSound)
+    End Sub
+
+    Private Sub PlayBrakeSound()
+        PlaySound(My.Resources.TimeOut)
+    End Sub
+
+    Private Sub HandleExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Flashes the reader status while the reader is faulted, stopped or idle.
+    ''' </summary>
+    Private Sub HandleRefreshTick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If StatusLabelSecondary.ForeColor = Color.Maroon Then
+            StatusLabelSecondary.ForeColor = Color.Red
+        Else
+            StatusLabelSecondary.ForeColor = Color.Maroon
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Tag polling: starts reading when the reader is connected and not reading.
+    ''' </summary>
+    Private Sub HandlePollTick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If _reader IsNot Nothing AndAlso _reader.IsConnected AndAlso _readerState <> M5eControl.CtrlState.ReadingTag Then
+            _reader.SetReadMode(1)
+        End If
+    End Sub
+
     Private Sub HandleShown(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Activate()
     End Sub

@@ -84,7 +84,7 @@ Partial Public Class frmProcess_AsRe
             ' Trim turns Nothing into an empty string, so a missing or blank station printer hides
             ' the status labels and action button and skips the connection.
             If (Not String.IsNullOrEmpty(Trim(App2.Shared.CurrentStation.stn_prt))) Then
-                App.Configuration.PrinterName = App2.Shared.CurrentStation.stn_prt
+                App.Configuration.PrinterIPAddress = App2.Shared.CurrentStation.stn_prt
                 Dim saved As Boolean = App.Configuration.Write()
                 SubscribePrinterStatus()
                 ' This blocks the UI thread for one second between subscribing to printer status
@@ -105,7 +105,7 @@ Partial Public Class frmProcess_AsRe
 
             Startup.InitializeRFIDSystem(Me)
 
-            _tagManager = RFIDTagManager.CreateInstance(0)
+            _tagManager = New RFIDTagManager(0)
             RefreshVisibilityLabels()
             LoadFormState()
 
@@ -137,7 +137,7 @@ Partial Public Class frmProcess_AsRe
         Dim level As LogLevel = LogLevel.Info
         ' The old entry is dropped first, and Debug replaces the Info default only in debug mode.
         Log.DestroyLogEntry()
-        If (App.Configuration.IsDebugMode) Then
+        If (App.Configuration.VerboseLoggingEnabled) Then
             level = LogLevel.Debug
         End If
         Log.UpdateLogEntry(Log.CreateNewLogEntry(level, App2.Shared.GetConfigRoot(), "SetLoggingLevel"))

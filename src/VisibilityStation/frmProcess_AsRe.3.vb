@@ -107,7 +107,7 @@ Partial Public Class frmProcess_AsRe
             Call ClearControlTexts()
             RefreshTimer.Enabled = True
             ConnectionLabel.Text = "Connecting..."
-            [Shared].CurrentAction = [Shared].ScanAction.Idle
+            [Shared].CurrentAction = [Shared].ScanAction.None
             ' Station 1 hides the action buttons instead of applying station state.
             If [Shared].CurrentStation.StationNum = 1 Then
                 RejectButton.Visible = False

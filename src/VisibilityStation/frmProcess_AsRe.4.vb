@@ -19,6 +19,62 @@ Partial Public Class frmProcess_AsRe
 
 
 #Region "EPC Scanning"
+    Private _lastTagEpc As String = String.Empty
+
+    ''' <summary>
+    ''' Handles each batch of tags from the reader on the UI thread. A new Omega128 tag is reported
+    ''' to the host, its daily record is shown and the visibility check records it. The same tag is
+    ''' handled again only after RefreshTimer2 has cleared the last tag.
+    ''' </summary>
+    Private Sub OnTagsRead(ByVal sender As M5eControl, ByVal tags As List(Of RFID.ThingMagic.C1G2.RFIDTag))
+        Try
+            If Me.InvokeRequired Then
+                Me.BeginInvoke(New M5eControl.RFIDTagsReadDelegate(AddressOf OnTagsRead), New Object() {sender, tags})
+                Return
+            End If
+            For Each tag As RFID.ThingMagic.C1G2.RFIDTag In tags
+                Dim omega As OMEGA128 = OMEGA128.Parse(tag.EPC)
+                If omega Is Nothing OrElse String.Compare(tag.EPCString, _lastTagEpc, True) = 0 Then Continue For
+                _lastTagEpc = tag.EPCString
+                RefreshTimer2.Enabled = True
+                _dailyRecord = Nothing
+                If Not mHostCtrl.ReportTag(omega.Id, tag.EPCString, _dailyRecord) OrElse _dailyRecord Is Nothing Then
+                    DetailLabel.Text = "No daily record for tag " & omega.Id
+                    BusyPanel.Visible = True
+                    ElapsedTimer.Enabled = True
+                    Continue For
+                End If
+                ApplyDailyRecord()
+                RunVisibilityCheck(omega, tag.EPCString)
+            Next
+        Catch ex As Exception
+            Logger.LogError(Logger.LogLevel.Error, "", Me.Name, "OnTagsRead", ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Makes a caption and a value label for each display item of the station, one row each. As in
+    ''' frmProcess, the row spacing is taken from the first label.
+    ''' </summary>
+    Private Sub RefreshVisibilityLabels()
+        Dim row As Integer = 0
+        For Each key As String In [Shared].DisplayItems
+            If String.IsNullOrEmpty(key) Then Continue For
+            row += 1
+            Dim caption As New Label()
+            Dim value As New Label()
+            PlaceLabel(caption, key, row)
+            If row = 1 Then _rowSpacing = caption.Height
+            PlaceLabelAt(value, key, row, Me.Width \ 2)
+            Me.Controls.Add(caption)
+            Me.Controls.Add(value)
+        Next
+    End Sub
+
+    Private Sub ClearLastTag(ByVal sender As Object, ByVal e As EventArgs)
+        _lastTagEpc = String.Empty
+        RefreshTimer2.Enabled = False
+    End Sub
 
 
 #End Region

@@ -49,7 +49,7 @@ Partial Public Class frmProcess_AsRe
     ''' <remarks>This really doesnt belong here, it should be in a base form.</remarks>
     Private Sub LoadSerialNumber()
 
-        ' Only devices whose ID matches one of the two values are kept. When several match, the
+        ' Only devices whose product ID (the low 16 bits of ID) matches one of the two values are kept. When several match, the
         ' last one in the list wins. When none match, _deviceSerial keeps its previous value.
         Try
             Dim m_devList As List(Of FTDI.FTDI.DeviceInfo) = Nothing
@@ -59,11 +59,11 @@ Partial Public Class frmProcess_AsRe
             'After we initialize we pull down a device listing
             'This forces the reader to find the comport
             'Check if we found any devices
-            If App.Fx.ListDevices(m_devList, m_retCode) Then
+            If FTDI.FTDI.ListDevices(m_devList, m_retCode) Then
                 'Loop through the list of devices
                 For Each dev As FTDI.FTDI.DeviceInfo In m_devList
                     'Find the M5e Client
-                    If dev.ID = 24577 OrElse dev.ID = 24593 Then
+                    If (dev.ID And &HFFFF) = 24577 OrElse (dev.ID And &HFFFF) = 24593 Then
                         'Cache it locally
                         _deviceSerial = dev.SerialNumber
                     End If
@@ -88,7 +88,7 @@ Partial Public Class frmProcess_AsRe
             If Not IsNothing(_m5eReader) Then
                 'Disconnect the gun
                 If _m5eReader.IsConnected Then
-                    _m5eReader.Disconnect()
+                    _m5eReader.Disable(1000)
                 End If
 
                 System.Threading.Thread.Sleep(250)
@@ -104,7 +104,7 @@ Partial Public Class frmProcess_AsRe
             ' power, antenna and Connect() are skipped. _isConnected is only set when StopReading
             ' succeeds.
             If _m5eReader.IsConnected Then
-                If _m5eReader.StopReading(0) Then
+                If _m5eReader.SetReadMode(0) Then
                     _isConnected = True
                     Exit Sub
                 End If
@@ -118,9 +118,9 @@ Partial Public Class frmProcess_AsRe
             End If
             ' Power comes from the application configuration. Power and antenna are set before
             ' Connect() is called.
-            _m5eReader.ReadPower = App.Configuration.ReadPower
-            _m5eReader.Antennae = Antennas.ONE
-            _m5eReader.Connect()
+            _m5eReader.TxPower = App.Configuration.RG900_TxPower_dBm
+            _m5eReader.Antenna = Antennas.ONE
+            _m5eReader.StartMonitoring()
 
         Catch ex As Exception
             CabineTRACK.Omega.BusinessLogic.Logger.Write(LogLevel.Error, My.Resources.AppCatCriticalFormErrors, Me.Name, "failed to kill the RTI Manager", ex.Message)
@@ -133,20 +133,20 @@ Partial Public Class frmProcess_AsRe
     ''' <remarks></remarks>
     Private Sub DisconnectReader()
         Try
-            If _controlState = M5eControl.CtrlState.TAGS_READING Then
+            If _controlState = M5eControl.CtrlState.ReadingTag Then
                 ConnectReader()
             End If
             'Before we abandon the gun, remove the event subscriptions
             AttachReaderEventsFallback()
             If _m5eReader IsNot Nothing Then
                 If _m5eReader.IsConnected Then
-                    Dim stopped As Boolean = _m5eReader.StopReading(0)
+                    Dim stopped As Boolean = _m5eReader.SetReadMode(0)
                 End If
                 ' IsConnected is checked again because stopping the read may have dropped the link
                 ' already.
                 If _m5eReader.IsConnected Then
                     System.Threading.Thread.Sleep(250)
-                    _m5eReader.Disconnect()
+                    _m5eReader.Disable(1000)
                 End If
                 'Delete the gun
                 _m5eReader = Nothing
@@ -162,9 +162,9 @@ Partial Public Class frmProcess_AsRe
     ''' </summary>
     Private Sub AttachReaderEvents()
         Try
-            AddHandler Me._m5eReader.Connected, New M5eControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged)
+            AddHandler Me._m5eReader.ConnectionStatusChanged, New M5eControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged)
             AddHandler Me._m5eReader.RFIDTagsRead, New M5eControl.RFIDTagsReadDelegate(AddressOf OnTagsRead)
-            AddHandler Me._m5eReader.Mgr_StateUpdate, New M5eControl.StatusChangeDelegate(AddressOf HandleStatusChange)
+            AddHandler Me._m5eReader.StatusChange, New M5eControl.StatusChangeDelegate(AddressOf HandleStatusChange)
         Catch ex As Exception
             CabineTRACK.Omega.BusinessLogic.Logger.Write(LogLevel.Error, My.Resources.AppCatCriticalFormErrors, Me.Name, "failed to add the event handlers", ex.Message)
         End Try
@@ -174,9 +174,9 @@ Partial Public Class frmProcess_AsRe
         Try
             ' A fresh delegate still removes the earlier handler, because VB delegates compare
             ' equal when they share target and method.
-            RemoveHandler Me._m5eReader.Connected, New M5eControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged)
+            RemoveHandler Me._m5eReader.ConnectionStatusChanged, New M5eControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged)
             RemoveHandler Me._m5eReader.RFIDTagsRead, New M5eControl.RFIDTagsReadDelegate(AddressOf OnTagsRead)
-            RemoveHandler Me._m5eReader.Mgr_StateUpdate, New M5eControl.StatusChangeDelegate(AddressOf HandleStatusChange)
+            RemoveHandler Me._m5eReader.StatusChange, New M5eControl.StatusChangeDelegate(AddressOf HandleStatusChange)
         Catch ex As Exception
             CabineTRACK.Omega.BusinessLogic.Logger.Write(LogLevel.Error, My.Resources.AppCatCriticalFormErrors, Me.Name, "failed to remove the event handlers", ex.Message)
         End Try

@@ -40,7 +40,7 @@ Partial Public Class frmProcess_AsRe
             Threading.Thread.Sleep(500)
             If App2.[Shared].Printer IsNot Nothing Then
                 If App2.[Shared].Printer.IsConnected Then
-                    App2.[Shared].Printer.Disconnect()
+                    App2.[Shared].Printer.Disable(5000)
                 End If
             End If
             ' Clearing the shared reference makes every later status read show not ready.
@@ -66,7 +66,7 @@ Partial Public Class frmProcess_AsRe
         Try
             Dim IsReady As Boolean = False
             If App2.[Shared].Printer IsNot Nothing Then
-                IsReady = App2.[Shared].Printer.IsReady
+                IsReady = App2.[Shared].Printer.IsConnected
             End If
 
             ItemStatusLabel.Text = If(IsReady, ControlResources.Printer_ReadyText, ControlResources.Printer_NotReadyText)
@@ -77,9 +77,25 @@ Partial Public Class frmProcess_AsRe
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Creates the printer control for the station's printer, follows its status and loads the
+    ''' station's print list. OnFormShown starts it.
+    ''' </summary>
+    Private Sub InitializeConnection()
+        App2.[Shared].Printer = New PrinterControl(New ZebraConfig With {.IPAddress = App.Configuration.PrinterIPAddress})
+        AddHandler App2.[Shared].Printer.ConnectionStatusChanged, AddressOf OnConnectionStatusChanged
+        App2.[Shared].Printer.LoadDisplayList(App2.[Shared].CurrentStation)
+        UpdateStatusDisplay()
+    End Sub
+
     Private Sub OnFormShown(ByVal sender As Object, ByVal e As EventArgs)
-        ' Needs App2.[Shared].Printer to be set before the form is shown.
-        App2.[Shared].Printer.Connect()
+        ' Needs App2.[Shared].Printer to be set before the form is shown; a station without a
+        ' printer has none.
+        App2.[Shared].Printer?.StartMonitoring()
+    End Sub
+
+    Private Sub CalibrateClick(ByVal sender As Object, ByVal e As EventArgs)
+        App2.[Shared].Printer?.CalibrateLabel()
     End Sub
 
 #End Region

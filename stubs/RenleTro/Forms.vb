@@ -77,7 +77,7 @@ Namespace RenleTro.Windows.Forms
         End Sub
 
         ''' <summary>A number from minValue to maxValue with at most decimals decimals; empty only when allowEmpty and not required.</summary>
-        Public Sub AddTextBoxIntegerValidation(box As TextBox, initialValue As Integer, minValue As Double, maxValue As Double,
+        Public Sub AddTextBoxIntegerValidation(box As TextBox, initialValue As Double, minValue As Double, maxValue As Double,
                                                decimals As Integer, allowEmpty As Boolean, required As Boolean)
             box.Text = initialValue.ToString(CultureInfo.InvariantCulture)
             mRules(box) = Function(text)
