@@ -462,8 +462,8 @@ Module [Shared]
 #Region " Enter Password "
 
     ''' <summary>
-    ''' Returns True only when the dialog closes with OK and the entered text equals
-    ''' expectedPassword. Cancel, a mismatch or any exception gives False. String.Compare is
+    ''' Returns True only when the dialog closes with OK and the entered text, encrypted as the stored
+    ''' password is, equals expectedPassword. Cancel, a mismatch or any exception gives False. String.Compare is
     ''' case-sensitive and treats two Nothing values as equal. The Using block disposes the form on
     ''' every path.
     ''' </summary>
@@ -473,7 +473,7 @@ Module [Shared]
             Using passwordForm As New frmEnterPassword()
                 If passwordForm.ShowDialog() = DialogResult.OK Then
                     Dim password As String = passwordForm.Password
-                    If String.Compare(password, expectedPassword) = 0 Then
+                    If String.Compare(Encryption.Encrypt(password), expectedPassword) = 0 Then
                         isValid = True
                     Else
                         MessageBox.Show("Error", "Incorrect Password", MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -371,7 +371,7 @@ Public Class M5eControl
     Protected mReadTagStopped As New AutoResetEvent(True)
     Protected mWriteTagStopped As New AutoResetEvent(True)
     Protected mPollReaderEvent As New ManualResetEvent(True)
-    Protected mWriteTagEvent As New ManualResetEvent(True)
+    Protected mWriteTagEvent As New ManualResetEvent(False)
     Protected mConfigurationChangeEvent As New ManualResetEvent(True)
 
     Protected Const ThreadSleep As Integer = 250

@@ -67,7 +67,7 @@ Partial Class frmMain_OLD
         Me.ProcessButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ProcessButton.Location = New System.Drawing.Point(11, 149)
         Me.ProcessButton.Name = "btnProcess"
-        Me.ProcessButton.Size = New System.Drawing.Size(225, 69)
+        Me.ProcessButton.Size = New System.Drawing.Size(110, 69)
         Me.ProcessButton.TabIndex = 2
         Me.ProcessButton.Text = "Process"
         Me.ProcessButton.UseVisualStyleBackColor = True
@@ -121,9 +121,9 @@ Partial Class frmMain_OLD
         'ConfigButton
         '
         Me.ConfigButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ConfigButton.Location = New System.Drawing.Point(11, 150)
+        Me.ConfigButton.Location = New System.Drawing.Point(126, 149)
         Me.ConfigButton.Name = "btnConfig"
-        Me.ConfigButton.Size = New System.Drawing.Size(225, 69)
+        Me.ConfigButton.Size = New System.Drawing.Size(110, 69)
         Me.ConfigButton.TabIndex = 16
         Me.ConfigButton.Tag = ""
         Me.ConfigButton.Text = "Config"

@@ -94,6 +94,22 @@ Partial Public Class frmOptions
         ' still holds its True default, and this line replaces it.
         _initialized = ViewOnly
         ' Add any initialization after the InitializeComponent() call.
+        AddHandler SaveButton.Click, AddressOf OkButton_Click
+        AddHandler ResetButton.Click, AddressOf CancelButton_Click
+        AddHandler CancelButton.Click, AddressOf SaveSettings_Click
+        AddHandler ApplyButton.Click, AddressOf ApplyOptionsAndConnect
+        AddHandler BrowseButton.Click, AddressOf HandleNoOpClick
+        AddHandler DetectButton.Click, AddressOf HandleNoOpClick
+        For Each menuButton As Button In {AlternateButton, HelpButton, TestButton, DefaultButton}
+            AddHandler menuButton.Click, AddressOf HandleButtonClick
+        Next
+        AddHandler AutoConnectCheckBox.CheckedChanged, AddressOf ApplyToggleState
+        AddHandler ShowWarningsCheckBox.CheckedChanged, AddressOf ApplyCheckBoxChoice
+        AddHandler AutoHideCheckBox.CheckedChanged, AddressOf ApplyCheckBoxChoice
+        For Each box As TextBox In {LanguageTextBox, HostTextBox, ConfigValueTextBox, IntervalTextBox, ApiKeyTextBox, NewValueTextBox, ConfirmValueTextBox}
+            AddHandler box.Enter, AddressOf OnConfigTextChanged
+        Next
+        AddHandler Me.Move, AddressOf PositionKeyboardButton
     End Sub
 
     'Form overrides dispose to clean up the component list.

@@ -1,7 +1,6 @@
 ' Replaces the RenleTro form helpers: the on-screen keyboard button, the text-box validator, the
 ' password hasher and the password prompt. Written from their callers in src/.
 Imports System.Globalization
-Imports System.Security.Cryptography
 Imports System.Text
 
 Namespace RenleTro
@@ -97,12 +96,13 @@ Namespace RenleTro.Windows.Forms
         End Function
     End Class
 
-    ''' <summary>One-way password hash: SHA-256 of the UTF-8 text, Base64.</summary>
+    ''' <summary>
+    ''' The stored form of a password: the station keeps its password encrypted with the library's
+    ''' Encryption, so the same text always gives the same stored value.
+    ''' </summary>
     Public Class PasswordHasher
         Public Shared Function HashPassword(password As String) As String
-            Using sha = SHA256.Create()
-                Return Convert.ToBase64String(sha.ComputeHash(Encoding.UTF8.GetBytes(If(password, ""))))
-            End Using
+            Return RenleTro.CabineTRACK.Omega.Encryption.Encrypt(password)
         End Function
     End Class
 
