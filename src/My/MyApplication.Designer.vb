@@ -17,7 +17,11 @@ Namespace My
         
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.VisibilityStation.frmMain_OLD
+            If Me.CommandLineArgs.Contains("frmMain") Then
+                Me.MainForm = Global.VisibilityStation.frmMain
+            Else
+                Me.MainForm = Global.VisibilityStation.frmMain_OLD
+            End If
         End Sub
     End Class
 End Namespace
