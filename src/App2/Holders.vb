@@ -81,7 +81,7 @@ End Class
 
 Friend Class Holder057
     Public Shared Sub Invoke(a As Object)
-        a.StartMonitoring()
+        a.StopReadTag()
     End Sub
 End Class
 
