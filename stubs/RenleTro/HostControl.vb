@@ -82,7 +82,7 @@ Namespace RenleTro.CabineTRACK.Omega
     End Class
 
     Public Class HostControl
-        Implements IDisposable
+        Inherits RenleTro.Utility.ThreadManager
 
         Public Delegate Sub ConnectionStatusChangedDelegate(sender As Object, e As Boolean)
         Public Delegate Sub AuthenticationChangedDelegate(sender As Object, reply As AuthenticationReply)
@@ -95,8 +95,6 @@ Namespace RenleTro.CabineTRACK.Omega
         Private ReadOnly mUser As String
         Private ReadOnly mPassword As String
         Private ReadOnly mRest As Boolean
-        Private mThread As Thread
-        Private ReadOnly mStop As New ManualResetEvent(False)
         Private ReadOnly mWake As New AutoResetEvent(False)
         Private mConnected, mAuthenticated, mReauthenticate, mVerbose As Boolean
         Private mAutoReconnect As Boolean = True
@@ -119,10 +117,9 @@ Namespace RenleTro.CabineTRACK.Omega
         Public ReadOnly Property LastAuthenticationMessage As String = String.Empty
         Public ReadOnly Property LastError As String = String.Empty
 
-        Public ReadOnly Property IsEnabled As Boolean
+        Public Overrides ReadOnly Property Name As String
             Get
-                Dim t = mThread
-                Return t IsNot Nothing AndAlso t.IsAlive
+                Return "HostControl"
             End Get
         End Property
 
@@ -190,28 +187,8 @@ Namespace RenleTro.CabineTRACK.Omega
             mWake.Set()
         End Sub
 
-        ''' <summary>Starts the monitoring thread; the first check raises the connection event.</summary>
-        Public Sub StartMonitoring()
-            If IsEnabled Then Return
-            mStop.Reset()
-            mConnected = False
-            mAuthenticated = False
-            mThread = New Thread(AddressOf Monitor) With {.IsBackground = True, .Name = "HostControl"}
-            mThread.Start()
-        End Sub
-
         Public Sub Connect()
             StartMonitoring()
-        End Sub
-
-        Public Function Disable(timeout_ms As Integer) As Boolean
-            mStop.Set()
-            Dim t = mThread
-            Return t Is Nothing OrElse t Is Thread.CurrentThread OrElse t.Join(timeout_ms)
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Disable(1000)
         End Sub
 
         ''' <summary>Checks the host again now.</summary>
@@ -220,7 +197,10 @@ Namespace RenleTro.CabineTRACK.Omega
             mWake.Set()
         End Sub
 
-        Private Sub Monitor()
+        ''' <summary>Watches the host; the first check raises the connection event.</summary>
+        Protected Overrides Sub ThreadMain()
+            mConnected = False
+            mAuthenticated = False
             Do
                 Dim site As String = Nothing
                 Dim up = Send("GET", "status", Nothing, site) = 200
@@ -234,7 +214,7 @@ Namespace RenleTro.CabineTRACK.Omega
                     RaiseEvent ConnectionStatusChanged(Me, up)
                     If Not up AndAlso Not mAutoReconnect Then Exit Do
                 End If
-            Loop Until WaitHandle.WaitAny(New WaitHandle() {mStop, mWake}, PollInterval_ms) = 0
+            Loop Until WaitHandle.WaitAny(New WaitHandle() {ThreadExitEvent, mWake}, PollInterval_ms) = 0
         End Sub
 
         Private Sub Authenticate()
