@@ -129,6 +129,62 @@ Partial Public Class frmProcess_AsRe
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Remake, rework and reject: the action is set and a reason is chosen from the host's list.
+    ''' Remake and rework are then confirmed with Next, reject with Update; Cancel drops the action.
+    ''' </summary>
+    Private Sub ChooseAction(ByVal action As [Shared].ScanAction)
+        [Shared].CurrentAction = action
+        Using reasons As New frmReasonWhy()
+            reasons.HostControl = mHostCtrl
+            reasons.ShowDialog(Me)
+            _reworkRecord = reasons.mCurrentReasonCodeRow
+        End Using
+        If _reworkRecord Is Nothing Then
+            [Shared].CurrentAction = [Shared].ScanAction.None
+            Return
+        End If
+        ConnectionLabel.Text = action.ToString() & ": " & _reworkRecord.Description
+        If action = [Shared].ScanAction.Reject Then
+            ConfigureSkipAndCancel()
+        Else
+            ConfigureConfirmAndCancel()
+        End If
+    End Sub
+
+    Private Sub RemakeClick(ByVal sender As Object, ByVal e As EventArgs)
+        ChooseAction([Shared].ScanAction.Remake)
+    End Sub
+
+    Private Sub ReworkClick(ByVal sender As Object, ByVal e As EventArgs)
+        ChooseAction([Shared].ScanAction.Rework)
+    End Sub
+
+    Private Sub RejectClick(ByVal sender As Object, ByVal e As EventArgs)
+        ChooseAction([Shared].ScanAction.Reject)
+    End Sub
+
+    ''' <summary>
+    ''' Next and Update confirm the action and the screen waits for the next tag; Cancel drops it.
+    ''' </summary>
+    Private Sub ConfirmClick(ByVal sender As Object, ByVal e As EventArgs)
+        LoadFormState()
+    End Sub
+
+    Private Sub CancelActionClick(ByVal sender As Object, ByVal e As EventArgs)
+        _reworkRecord = Nothing
+        LoadFormState()
+    End Sub
+
+    Private Sub ClearScreenClick(ByVal sender As Object, ByVal e As EventArgs)
+        ClearControlTexts()
+        ConnectionLabel.Text = String.Empty
+    End Sub
+
+    Private Sub ExitClick(ByVal sender As Object, ByVal e As EventArgs)
+        Me.Close()
+    End Sub
+
     Private Sub ClearControlTexts()
         Dim key As String
         Dim ctl As Control

@@ -44,6 +44,26 @@ Partial Public Class frmProcess_AsRe
 
 #Region "Base Form Routines"
     ''' <summary>
+    ''' PollTimer flashes the reader status; ElapsedTimer flashes the error panel.
+    ''' </summary>
+    Private Sub FlashReaderStatus(ByVal sender As Object, ByVal e As EventArgs)
+        StatusLabel.ForeColor = If(StatusLabel.ForeColor = Color.Maroon, Color.Red, Color.Maroon)
+    End Sub
+
+    Private Sub FlashErrorPanel(ByVal sender As Object, ByVal e As EventArgs)
+        BusyPanel.BackColor = If(BusyPanel.BackColor = Color.Red, Color.Yellow, Color.Red)
+    End Sub
+
+    ''' <summary>
+    ''' RefreshTimer clears the message and the error panel shown after a scan.
+    ''' </summary>
+    Private Sub ClearMessage(ByVal sender As Object, ByVal e As EventArgs)
+        RefreshTimer.Enabled = False
+        ElapsedTimer.Enabled = False
+        BusyPanel.Visible = False
+    End Sub
+
+    ''' <summary>
     ''' Finds The Reader PID based on serial number.
     ''' </summary>
     ''' <remarks>This really doesnt belong here, it should be in a base form.</remarks>
