@@ -35,16 +35,6 @@ Public Class ProcessTests
     End Sub
 
     <Fact>
-    Public Sub TagManagerCountsRepeatedReadsWithinItsTimeout()
-        Dim manager As New RFIDTagManager(300)
-        Assert.Equal(1, manager.GetReadCount("1234"))
-        Assert.Equal(2, manager.GetReadCount("1234"))
-        Assert.Equal(1, manager.GetReadCount("1235"))
-        Threading.Thread.Sleep(400)
-        Assert.Equal(1, manager.GetReadCount("1234"))
-    End Sub
-
-    <Fact>
     Public Sub ReworkScreenRecordsTheObservationOfATagRead()
         Using stations As New Stations()
             Dim host = LogOn(5)

@@ -21,4 +21,14 @@ Public Class RFIDTagManagerTests
         Assert.False(manager.Remove("E2002"))
     End Sub
 
+    <Fact>
+    Public Sub TagManagerCountsRepeatedReadsWithinItsTimeout()
+        Dim manager As New RFIDTagManager(300)
+        Assert.Equal(1, manager.GetReadCount("1234"))
+        Assert.Equal(2, manager.GetReadCount("1234"))
+        Assert.Equal(1, manager.GetReadCount("1235"))
+        Threading.Thread.Sleep(400)
+        Assert.Equal(1, manager.GetReadCount("1234"))
+    End Sub
+
 End Class

@@ -86,15 +86,11 @@ Friend Class LicenseValidator
         VALIDATION_OK = 1
     End Enum
 
-    Private mClosed As Boolean
-
     Public Function Close(timeout_ms As Integer) As Integer
-        mClosed = True
         Return 0
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        mClosed = True
     End Sub
 End Class
 
