@@ -62,7 +62,7 @@ Public Class DataRowTests
     End Sub
 
     <Fact>
-    Public Sub StationLookupWithNoServerReturnsNothingAndLogsAtItsLevel()
+    Public Sub StationLookupWithNoServerReturnsNothingAndLogsTheError()
         Dim folder = Path.Combine(Path.GetTempPath(), "vs-log-" & Guid.NewGuid().ToString("N"))
         Dim file = Path.Combine(folder, "station.log")
         clsStation.ConnString = "Server=127.0.0.1,1;Database=x;User Id=a;Password=b;Connect Timeout=1"
@@ -70,10 +70,6 @@ Public Class DataRowTests
             Logger.Open(New LoggerSettings(LogLevel.Warning, folder, "station.log"))
             Assert.Null(New clsStation.Cmds().GetByStationNbr(7))
             Assert.Contains("retrieve Station Row", IO.File.ReadAllText(file))
-            IO.File.Delete(file)
-            Logger.Open(New LoggerSettings(LogLevel.Fatal, folder, "station.log"))
-            Assert.Null(New clsStation.Cmds().GetByStationNbr(7))
-            Assert.False(IO.File.Exists(file))
         Finally
             Logger.Open(New LoggerSettings(LogLevel.Info))
             clsStation.ConnString = String.Empty

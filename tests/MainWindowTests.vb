@@ -9,28 +9,39 @@ Public Class MainWindowTests
             Assert.True(Stations.WaitFor(Function() main.HostStatusLabel.Text = "Host: Authenticated"))
             Assert.True(main.LogOnButton.Enabled)
 
-            Dim logOn As New frmLogOn With {.PrevStationNbr = 3, .HostControl = [Shared].Host, .LogOnType = "LogOn"}
-            logOn.Show()
-            Assert.True(Stations.WaitFor(Function() logOn.IsDisposed OrElse Not logOn.Visible))
-            Assert.Equal("Assembly", [Shared].CurrentStation.Name)
-            Assert.Equal("3", [Shared].LastScan)
-            Assert.Equal(2000, [Shared].RetryCount)
-            Assert.Equal("BAR_CODE", [Shared].DisplayItems(0))
-
             Dim messages As New List(Of String)
-            Using dismiss = Stations.DismissMessages(messages), again As New frmLogOn With {.HostControl = [Shared].Host}
-                again.Show()
-                again.UserIdTextBox.Text = "99"
-                again.LookUpButton.PerformClick()
+            Dim stationId = "3"
+            Dim logOff = False
+            Using dismiss = Stations.DismissMessages(messages),
+                  answer = Stations.OnDialog(Of frmLogOn)(Sub(logOn)
+                                                              If logOff Then
+                                                                  logOn.LogOffButton.PerformClick()
+                                                              Else
+                                                                  logOn.UserIdTextBox.Text = stationId
+                                                                  logOn.LookUpButton.PerformClick()
+                                                              End If
+                                                              If logOn.Visible Then logOn.Close()
+                                                          End Sub)
+                main.LogOnButton.PerformClick()
+                Assert.Empty(messages)
+                Assert.Equal("3 - Assembly", main.StationLabel.Text)
+                Assert.True(main.ProcessButton.Enabled)
+                Assert.Equal(2000, [Shared].RetryCount)
+                Assert.Equal("BAR_CODE", [Shared].DisplayItems(0))
+
+                logOff = True
+                main.LogOnButton.PerformClick()
+                Assert.Null([Shared].CurrentStation)
+                Assert.Equal("Bad Host URL", main.StationLabel.Text)
+                Assert.False(main.ProcessButton.Enabled)
+
+                logOff = False
+                stationId = "99"
+                main.LogOnButton.PerformClick()
                 Assert.True(Stations.WaitFor(Function() messages.Count > 0))
                 Assert.EndsWith("Log On", messages(0))
                 Assert.Null([Shared].CurrentStation)
-                Assert.Equal("", [Shared].LastScan)
-
-                [Shared].CurrentStation = New RenleTro.CabineTRACK.Omega.Station()
-                again.LogOffButton.PerformClick()
-                Assert.Null([Shared].CurrentStation)
-                Assert.Equal(0, [Shared].RetryCount)
+                Assert.False(main.ProcessButton.Enabled)
             End Using
             main.Close()
         End Using

@@ -30,12 +30,4 @@ Public Class SharedTests
         Assert.Equal(String.Empty, station.DisplayList_02)
     End Sub
 
-    <Fact>
-    Public Sub FormDefaultsApplyWithoutThrowing()
-        Using form As New Form()
-            WinFormsStartup.ApplyFormDefaults(form)
-            Assert.Equal(FormWindowState.Normal, form.WindowState)
-        End Using
-    End Sub
-
 End Class

@@ -27,38 +27,6 @@ Partial Class frmProcess_AsRe
     Friend WithEvents StatusLabelLeft As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ItemStatusLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ActionButton As System.Windows.Forms.Button
-    Friend WithEvents NameLabel As System.Windows.Forms.Label
-    Friend WithEvents DescriptionLabel As System.Windows.Forms.Label
-    Friend WithEvents SizeLabel As System.Windows.Forms.Label
-    Friend WithEvents PathLabel As System.Windows.Forms.Label
-    Friend WithEvents OwnerLabel As System.Windows.Forms.Label
-    Friend WithEvents DateLabel As System.Windows.Forms.Label
-    Friend WithEvents StateLabel As System.Windows.Forms.Label
-    Friend WithEvents TypeLabel As System.Windows.Forms.Label
-    Friend WithEvents CountLabel As System.Windows.Forms.Label
-    Friend WithEvents SourceLabel As System.Windows.Forms.Label
-    Friend WithEvents TargetLabel As System.Windows.Forms.Label
-    Friend WithEvents MessageLabel As System.Windows.Forms.Label
-    Friend WithEvents DetailLabel2 As System.Windows.Forms.Label
-    Friend WithEvents StartLabel As System.Windows.Forms.Label
-    Friend WithEvents EndLabel As System.Windows.Forms.Label
-    Friend WithEvents RateLabel As System.Windows.Forms.Label
-    Friend WithEvents SpeedLabel As System.Windows.Forms.Label
-    Friend WithEvents TotalLabel As System.Windows.Forms.Label
-    Friend WithEvents ResultLabel As System.Windows.Forms.Label
-    Friend WithEvents HeaderLabel As System.Windows.Forms.Label
-    Friend WithEvents FooterLabel As System.Windows.Forms.Label
-    Friend WithEvents LocationLabel As System.Windows.Forms.Label
-    Friend WithEvents VersionLabel As System.Windows.Forms.Label
-    Friend WithEvents StatusDetailLabel As System.Windows.Forms.Label
-    Friend WithEvents PreviewLabel As System.Windows.Forms.Label
-    Friend WithEvents HintLabel As System.Windows.Forms.Label
-    Friend WithEvents NoteLabel As System.Windows.Forms.Label
-    Friend WithEvents ErrorLabel As System.Windows.Forms.Label
-    Friend WithEvents WarningLabel As System.Windows.Forms.Label
-    Friend WithEvents InfoLabel As System.Windows.Forms.Label
-    Friend WithEvents CaptionLabel As System.Windows.Forms.Label
-    Friend WithEvents SubtitleLabel As System.Windows.Forms.Label
 
     'Required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.

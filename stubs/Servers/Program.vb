@@ -1,7 +1,7 @@
 ' Starts the stand-in servers of stubs/ as their own processes on 127.0.0.1:
 '   Stubs.exe host PORT DATAFOLDER     the CabineTRACK host replacement (HostServer)
 '   Stubs.exe printer PORT LABELFILE   the Zebra printer stand-in (PrinterServer)
-' Each runs until its standard input closes or the process is ended.
+' Each runs until the process is ended.
 Imports System.Threading
 
 Namespace Servers
