@@ -318,10 +318,10 @@ Namespace VisibilityStation
 							If Timer.ElapsedMilliseconds > mTimerTimeoutMilliseconds Then
 								Timer.Reset()
 								Logger.Log(LogLevel.Verbose, "Printer Control checking the printer connection")
-								' The host-status query is used as a liveness probe. On failure
-								' the stopwatch is left reset, so after reconnecting, Timer.Start
+								' GetIPAddress is used as a liveness probe. On failure the
+								' stopwatch is left reset, so after reconnecting, Timer.Start
 								' counts the interval from zero.
-								If Not mPrinter.GetHostStatus(IPAddress) Then
+								If Not mPrinter.GetIPAddress(IPAddress) Then
 									SetState(CtrlState.Stopped)
 									DisconnectPrinter()
 								Else

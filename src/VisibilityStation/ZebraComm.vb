@@ -113,8 +113,7 @@ Public Class ZebraComm
     End Function
 
     ''' <summary>
-    ''' A status check: the printer must answer the host-status query (three replies). A paper-out or
-    ''' pause flag in the first reply is reported in ErrorMessage but still counts as an answer.
+    ''' A status check: the printer must answer the host-status query (three replies).
     ''' </summary>
     Private Shared Function CheckStatus(ByVal Printer As ZebraComm, ByRef ErrorMessage As String) As Boolean
         Printer.ReplyQueue.Clear()
@@ -126,10 +125,6 @@ Public Class ZebraComm
         If Replies(0) Is Nothing Then
             ErrorMessage = "Printer did not answer the status query"
             Return False
-        End If
-        Dim Flags = Replies(0).Split(","c)
-        If Flags.Length > 2 AndAlso (Flags(1) = "1" OrElse Flags(2) = "1") Then
-            ErrorMessage = If(Flags(1) = "1", "Printer is out of paper", "Printer is paused")
         End If
         Return True
     End Function
