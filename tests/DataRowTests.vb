@@ -34,16 +34,14 @@ Public Class DataRowTests
         Assert.Equal("Col14", row.alDisplayList(13))
 
         Dim without13 As New clsStation.Row(StationRow(""))
-        Assert.Equal(19, without13.alDisplayList.Count)
-        Assert.Equal("Col14", without13.alDisplayList(12))
+        Assert.Equal(20, without13.alDisplayList.Count)
+        Assert.Equal("", without13.alDisplayList(12))
+        Assert.Equal("Col14", without13.alDisplayList(13))
     End Sub
 
     <Fact>
-    Public Sub StationRowMissingAColumnIsPartlyFilled()
-        Dim row As New clsStation.Row(StationRow("Col13", "stWaitMsg"))
-        Assert.Equal("Col20", row.DisplayList_20)
-        Assert.Equal("", row.CreateBy)
-        Assert.Null(row.alDisplayList)
+    Public Sub StationRowMissingAColumnThrows()
+        Assert.ThrowsAny(Of ArgumentException)(Function() New clsStation.Row(StationRow("Col13", "stWaitMsg")))
     End Sub
 
     <Fact>

@@ -65,6 +65,7 @@ Public Class M5eControlTests
         SyncLock mStates
             Assert.True(mStates.Where(Function(s) s = M5eControl.CtrlState.Faulted).Count() >= 2)
         End SyncLock
+        Assert.True(mReader.StopReadTagWithWait(300))
         File.WriteAllText(mField, "")
         Assert.True(mConnected.WaitOne(5000))
     End Sub

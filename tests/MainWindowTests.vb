@@ -12,8 +12,10 @@ Public Class MainWindowTests
             Dim messages As New List(Of String)
             Dim stationId = "3"
             Dim logOff = False
+            Dim idBoxInView = False
             Using dismiss = Stations.DismissMessages(messages),
                   answer = Stations.OnDialog(Of frmLogOn)(Sub(logOn)
+                                                              idBoxInView = logOn.ClientRectangle.Contains(logOn.UserIdTextBox.Bounds) AndAlso Not logOn.UserIdTextBox.Bounds.IntersectsWith(logOn.EnterIdLabel.Bounds)
                                                               If logOff Then
                                                                   logOn.LogOffButton.PerformClick()
                                                               Else
@@ -24,6 +26,7 @@ Public Class MainWindowTests
                                                           End Sub)
                 main.LogOnButton.PerformClick()
                 Assert.Empty(messages)
+                Assert.True(idBoxInView)
                 Assert.Equal("3 - Assembly", main.StationLabel.Text)
                 Assert.True(main.ProcessButton.Enabled)
                 Assert.Equal(2000, [Shared].RetryCount)

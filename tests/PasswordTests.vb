@@ -19,7 +19,7 @@ Public Class PasswordTests
         Assert.True(Check("DEFAULT_PASSWORD_PLACEHOLDER", True, messages))
         Assert.Empty(messages)
         Assert.False(Check("default_password_placeholder", True, messages))
-        Assert.EndsWith("Incorrect Password", Assert.Single(messages))
+        Assert.EndsWith("|Error", Assert.Single(messages))
         Assert.False(Check("DEFAULT_PASSWORD_PLACEHOLDER", False, messages))
         Assert.Single(messages)
     End Sub

@@ -11,7 +11,9 @@ Public Class PrinterControlTests
             offline.StartMonitoring()
             Threading.Thread.Sleep(1000)
             Assert.False(offline.IsConnected)
-            offline.Disable(0)
+            Assert.False(New ZebraComm().GetHostStatus(Nothing))
+            Assert.True(offline.SetCommPort("COM9", 19200))
+            Assert.True(offline.Disable(2000))
 
             Dim labels = stations.StartPrinter()
             Dim states As New Concurrent.ConcurrentQueue(Of Boolean)

@@ -65,7 +65,13 @@ Public Class ProcessTests
                 Assert.True(Stations.WaitFor(Function() messages.Count = 2))
                 Assert.Null(reasons.mCurrentReasonCodeRow)
 
+                reasons.WhyTextBox.Text = "2"
+                reasons.OkButton.PerformClick()
+                Assert.Equal(2, reasons.mCurrentReasonCodeRow.Why)
+
                 [Shared].CurrentAction = [Shared].ScanAction.Rework
+                reasons.Show()
+                reasons.WhyTextBox.Text = "0"
                 reasons.OkButton.PerformClick()
                 Assert.Equal(0, reasons.mCurrentReasonCodeRow.Why)
 

@@ -9,7 +9,7 @@ Public Class RFIDTagManagerTests
     <Fact>
     Public Sub TagIsRegisteredRefreshedWhenExpiredAndPurged()
         Dim manager As New RFIDTagManager(200)
-        Assert.Equal(2, manager.UpsertTag("E2001"))
+        Assert.Equal(1, manager.UpsertTag("E2001"))
         Assert.Equal(2, manager.UpsertTag("E2001"))
         Threading.Thread.Sleep(300)
         Assert.Equal(1, manager.UpsertTag("E2001"))

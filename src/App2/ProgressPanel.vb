@@ -7,13 +7,12 @@ Partial Friend NotInheritable Class ProgressPanel
 
     Friend Sub New(ByVal checkName As String, ByVal progress As Integer, ByVal maxProgress As Integer)
         MyClass.New()
-        ' Clamped to 1..maxProgress; the lower check runs last, so it wins when maxProgress is
-        ' below 1.
+        ' Clamped to 1..maxProgress; when maxProgress is below 1 the value is maxProgress.
         If progress > maxProgress Then
             progress = maxProgress
         End If
         If progress < 1 Then
-            progress = 1
+            progress = Math.Min(1, maxProgress)
         End If
         lblStatus.Text = checkName
         progressUpdate.Value = 1

@@ -1,65 +1,68 @@
 Namespace App2
 ''' <summary>
-''' Holds the eight parts of a private key as Blobs. The two export methods write the header and
-''' then the parts in a fixed order, and Parse reads them back in its own fixed order.
+''' Holds the eight parts of a private key as Blobs: the modulus (the key block), the public
+''' exponent, the private exponent (the data block), the two primes, the two CRT exponents and
+''' the coefficient. ExportFullBlob writes the header and then the parts in a fixed order, and
+''' Parse reads them back in the same order.
 ''' </summary>
 Friend NotInheritable Class RsaPrivateKeyBlob
 	Inherits SealedPacket
-	Private ReadOnly _modulus As Blob
 	Private ReadOnly _publicExponent As Blob
-	Private ReadOnly _privateExponent As Blob
 	Private ReadOnly _prime1 As Blob
 	Private ReadOnly _prime2 As Blob
+	Private ReadOnly _exponent1 As Blob
+	Private ReadOnly _exponent2 As Blob
 	Private ReadOnly _coefficient As Blob
-	Friend Sub New(ByVal keyBlock As Blob, ByVal modulus As Blob, ByVal dataBlock As Blob, ByVal publicExponent As Blob, ByVal privateExponent As Blob, ByVal prime1 As Blob, ByVal prime2 As Blob, ByVal coefficient As Blob)
+	Friend Sub New(ByVal keyBlock As Blob, ByVal publicExponent As Blob, ByVal dataBlock As Blob, ByVal prime1 As Blob, ByVal prime2 As Blob, ByVal exponent1 As Blob, ByVal exponent2 As Blob, ByVal coefficient As Blob)
 		MyBase.New(EmbeddedResourceReader.ReadInt32(25228) <> 0, keyBlock, dataBlock)
-		Me._modulus = modulus
 		Me._publicExponent = publicExponent
-		Me._privateExponent = privateExponent
 		Me._prime1 = prime1
 		Me._prime2 = prime2
+		Me._exponent1 = exponent1
+		Me._exponent2 = exponent2
 		Me._coefficient = coefficient
 	End Sub
 	Friend Function ExportFullBlob() As Byte()
 		Dim keyBytes As Byte() = Me.KeyBlock.GetBytes()
 		Dim dataBytes As Byte() = Me.DataBlock.GetBytes()
-		Dim modulusBytes As Byte() = Me._modulus.GetBytes()
 		Dim publicExponentBytes As Byte() = Me._publicExponent.GetBytes()
-		Dim privateExponentBytes As Byte() = Me._privateExponent.GetBytes()
 		Dim prime1Bytes As Byte() = Me._prime1.GetBytes()
 		Dim prime2Bytes As Byte() = Me._prime2.GetBytes()
+		Dim exponent1Bytes As Byte() = Me._exponent1.GetBytes()
+		Dim exponent2Bytes As Byte() = Me._exponent2.GetBytes()
 		Dim coefficientBytes As Byte() = Me._coefficient.GetBytes()
 		' The buffer size is the fixed header length plus every part's length. Adding or dropping
 		' a part means changing this sum and the write sequence below together.
-		Dim result As Byte() = New Byte(EmbeddedResourceReader.ReadInt32(24972) + keyBytes.Length + dataBytes.Length + modulusBytes.Length + publicExponentBytes.Length + privateExponentBytes.Length + prime1Bytes.Length + prime2Bytes.Length + coefficientBytes.Length - 1) {}
+		Dim result As Byte() = New Byte(EmbeddedResourceReader.ReadInt32(24972) + keyBytes.Length + dataBytes.Length + publicExponentBytes.Length + prime1Bytes.Length + prime2Bytes.Length + exponent1Bytes.Length + exponent2Bytes.Length + coefficientBytes.Length - 1) {}
 		result(EmbeddedResourceReader.ReadInt32(24976)) = CByte(EmbeddedResourceReader.ReadInt32(24980))
 		' Both exports take the header tag from the private exponent's Tag. CShort throws
 		' OverflowException if that tag lies outside the Int16 range.
-		Dim tagBytes As Byte() = InstanceHolder33.Invoke(CShort(Me._privateExponent.Tag))
+		Dim tagBytes As Byte() = InstanceHolder33.Invoke(CShort(Me.DataBlock.Tag))
 		InstanceHolder1073.CopyTo(tagBytes, result, EmbeddedResourceReader.ReadInt32(24984))
 		Dim position As Integer = EmbeddedResourceReader.ReadInt32(24988)
 		' Each WriteFields call returns the next free position, so the calls must stay chained in
 		' this order.
 		position = SealedPacket.WriteFields(keyBytes, result, position)
 		position = SealedPacket.WriteFields(dataBytes, result, position)
-		position = SealedPacket.WriteFields(modulusBytes, result, position)
 		position = SealedPacket.WriteFields(publicExponentBytes, result, position)
-		position = SealedPacket.WriteFields(privateExponentBytes, result, position)
 		position = SealedPacket.WriteFields(prime1Bytes, result, position)
 		position = SealedPacket.WriteFields(prime2Bytes, result, position)
+		position = SealedPacket.WriteFields(exponent1Bytes, result, position)
+		position = SealedPacket.WriteFields(exponent2Bytes, result, position)
 		position = SealedPacket.WriteFields(coefficientBytes, result, position)
 		Return result
 	End Function
 	''' <summary>
-	''' Writes only the key and data blocks. The exponents, primes and coefficient never reach this
-	''' blob, though the header still carries the private exponent's tag.
+	''' Writes only the modulus and the public exponent. The private exponent, primes and
+	''' coefficient never reach this blob, though the header still carries the private exponent's
+	''' tag.
 	''' </summary>
 	Friend Function ExportPublicBlob() As Byte()
 		Dim keyBytes As Byte() = Me.KeyBlock.GetBytes()
-		Dim dataBytes As Byte() = Me.DataBlock.GetBytes()
+		Dim dataBytes As Byte() = Me._publicExponent.GetBytes()
 		Dim result As Byte() = New Byte(keyBytes.Length + dataBytes.Length + EmbeddedResourceReader.ReadInt32(24992) - 1) {}
 		result(EmbeddedResourceReader.ReadInt32(24996)) = CByte(EmbeddedResourceReader.ReadInt32(25000))
-		Dim tagBytes As Byte() = InstanceHolder33.Invoke(CShort(Me._privateExponent.Tag))
+		Dim tagBytes As Byte() = InstanceHolder33.Invoke(CShort(Me.DataBlock.Tag))
 		InstanceHolder1073.CopyTo(tagBytes, result, EmbeddedResourceReader.ReadInt32(25004))
 		Dim position As Integer = EmbeddedResourceReader.ReadInt32(25008)
 		position = SealedPacket.WriteFields(keyBytes, result, position)
@@ -73,14 +76,14 @@ Friend NotInheritable Class RsaPrivateKeyBlob
 	Friend Shared Function Parse(ByVal data As Byte()) As RsaPrivateKeyBlob
 		Dim position As Integer = EmbeddedResourceReader.ReadInt32(25012)
 		Dim keyBytes As Byte() = SealedPacket.ReadBlock(data, position)
-		Dim modulusBytes As Byte() = SealedPacket.ReadBlock(data, position)
 		Dim dataBytes As Byte() = SealedPacket.ReadBlock(data, position)
 		Dim publicExponentBytes As Byte() = SealedPacket.ReadBlock(data, position)
-		Dim privateExponentBytes As Byte() = SealedPacket.ReadBlock(data, position)
 		Dim prime1Bytes As Byte() = SealedPacket.ReadBlock(data, position)
 		Dim prime2Bytes As Byte() = SealedPacket.ReadBlock(data, position)
+		Dim exponent1Bytes As Byte() = SealedPacket.ReadBlock(data, position)
+		Dim exponent2Bytes As Byte() = SealedPacket.ReadBlock(data, position)
 		Dim coefficientBytes As Byte() = SealedPacket.ReadBlock(data, position)
-		Return New RsaPrivateKeyBlob(New Blob(EmbeddedResourceReader.ReadInt32(25016), keyBytes), New Blob(EmbeddedResourceReader.ReadInt32(25020), modulusBytes), New Blob(EmbeddedResourceReader.ReadInt32(25024), dataBytes), New Blob(EmbeddedResourceReader.ReadInt32(25028), publicExponentBytes), New Blob(EmbeddedResourceReader.ReadInt32(25032), privateExponentBytes), New Blob(EmbeddedResourceReader.ReadInt32(25036), prime1Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25040), prime2Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25044), coefficientBytes))
+		Return New RsaPrivateKeyBlob(New Blob(EmbeddedResourceReader.ReadInt32(25016), keyBytes), New Blob(EmbeddedResourceReader.ReadInt32(25020), publicExponentBytes), New Blob(EmbeddedResourceReader.ReadInt32(25024), dataBytes), New Blob(EmbeddedResourceReader.ReadInt32(25028), prime1Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25032), prime2Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25036), exponent1Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25040), exponent2Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25044), coefficientBytes))
 	End Function
 	Private Shared Function ToInt32(ByVal buffer As Byte(), ByVal offset As Integer) As Integer
 		' The byte at offset is the only one not shifted, so it supplies the lowest bits of the
@@ -156,13 +159,12 @@ Friend NotInheritable Class RsaPrivateKeyBlob
 			Dim privateExponentBytes As Byte() = New Byte(keySize - 1) {}
 			' If the buffer is too short for the private exponent, the array keeps its default
 			' contents and parsing still succeeds.
-			If position + keySize + offset <= buffer.Length Then
+			If position + keySize <= buffer.Length Then
 				InstanceHolder1094.Invoke(buffer, position, privateExponentBytes, EmbeddedResourceReader.ReadInt32(25192), keySize)
 				InstanceHolder1305.Invoke(privateExponentBytes)
 			End If
-			' The constructor arguments are positional. Here the modulus becomes KeyBlock, the
-			' public exponent becomes Modulus, and the private exponent becomes DataBlock. Each
-			' later part likewise lands one slot off from its property name.
+			' The modulus becomes KeyBlock and the private exponent DataBlock; the other parts go
+			' to the properties of their names.
 			Return New RsaPrivateKeyBlob(New Blob(EmbeddedResourceReader.ReadInt32(25196), modulusBytes), New Blob(EmbeddedResourceReader.ReadInt32(25200), exponentBytes), New Blob(EmbeddedResourceReader.ReadInt32(25204), privateExponentBytes), New Blob(EmbeddedResourceReader.ReadInt32(25208), prime1Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25212), prime2Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25216), exponent1Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25220), exponent2Bytes), New Blob(EmbeddedResourceReader.ReadInt32(25224), coefficientBytes))
 		Catch ex As Exception
 			Throw InstanceHolder45.Invoke(ResourceStrings.GetString(27762), ex)
@@ -170,7 +172,7 @@ Friend NotInheritable Class RsaPrivateKeyBlob
 	End Function
 	Friend ReadOnly Property Modulus As Blob
 		Get
-			Return Me._modulus
+			Return Me.KeyBlock
 		End Get
 	End Property
 	Friend ReadOnly Property PublicExponent As Blob
@@ -180,7 +182,7 @@ Friend NotInheritable Class RsaPrivateKeyBlob
 	End Property
 	Friend ReadOnly Property PrivateExponent As Blob
 		Get
-			Return Me._privateExponent
+			Return Me.DataBlock
 		End Get
 	End Property
 	Friend ReadOnly Property Prime1 As Blob

@@ -476,7 +476,7 @@ Module [Shared]
                     If String.Compare(Encryption.Encrypt(password), expectedPassword) = 0 Then
                         isValid = True
                     Else
-                        MessageBox.Show("Error", "Incorrect Password", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        MessageBox.Show("Incorrect Password", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End If
                 End If
             End Using

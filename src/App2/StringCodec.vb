@@ -49,12 +49,12 @@ Friend NotInheritable Class StringCodec
 
     ''' <summary>
     ''' The name must match the manifest resource name exactly. If it is not found, the stream is
-    ''' Nothing and the Bitmap constructor throws.
+    ''' Nothing and the Bitmap constructor throws. The stream is left open, because the bitmap
+    ''' reads from it for as long as it lives.
     ''' </summary>
     Friend Shared Function LoadEmbeddedBitmap(ByVal resourceName As String) As System.Drawing.Bitmap
-        Using stream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(resourceName)
-            Return New System.Drawing.Bitmap(stream)
-        End Using
+        Dim stream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(resourceName)
+        Return New System.Drawing.Bitmap(stream)
     End Function
 
     ''' <summary>

@@ -322,6 +322,7 @@ Public Class M5eControl
     ''' </summary>
     Public Function StopReadTagWithWait(Optional ByVal Timeout_ms As Integer = 1500) As Boolean
         Dim TimeoutOccurred As Boolean = True
+        mReadTagStopped.Reset()
         StopReadTag()
         If mReadTagStopped.WaitOne(Timeout_ms, False) Then
             TimeoutOccurred = False
@@ -347,6 +348,7 @@ Public Class M5eControl
     ''' </summary>
     Public Function StopWriteTagWithWait(Optional ByVal Timeout_ms As Integer = 1500) As Boolean
         Dim TimeoutOccurred As Boolean = True
+        mWriteTagStopped.Reset()
         StopWriteTag()
         If mWriteTagStopped.WaitOne(Timeout_ms, False) Then
             TimeoutOccurred = False
@@ -677,7 +679,7 @@ Public Class M5eControl
             status = mMercuryComm.SetGen2Protocol(ProtocolValue.InventoryTarget, 0, CByte(0), CByte(mGen2Target))
         End If
         If status Then
-            status = mMercuryComm.SetGen2Protocol(ProtocolValue.Q, 0, LinkFreqIndex, CByte(0))
+            status = mMercuryComm.SetGen2Protocol(ProtocolValue.Q, 0, LinkFreqIndex, mGen2StartingQ)
         End If
 
         Return status
@@ -880,6 +882,7 @@ Public Class M5eControl
             rdr.Dispose()
             rdr = Nothing
         Catch ex As Exception
+            rdr.Dispose()
             RetVal = False
         End Try
         Return RetVal

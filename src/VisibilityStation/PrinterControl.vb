@@ -93,6 +93,10 @@ Namespace VisibilityStation
 		Protected mIPAddress As String
 		Protected mPortName As String
 		Protected mBaudRate As Integer
+		Protected mParity As System.IO.Ports.Parity = IO.Ports.Parity.None
+		Protected mDataBits As Integer = 8
+		Protected mStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
+		Protected mHandshake As System.IO.Ports.Handshake = IO.Ports.Handshake.None
 		Protected mConfig As ZebraConfig
 		Protected mCurrentState As CtrlState = CtrlState.Idle
 		Protected mEventQueue As BlockingQueue(Of CtrlEvent)
@@ -143,6 +147,11 @@ Namespace VisibilityStation
 		Public Function SetCommPort(ByVal PortName As String, ByVal BaudRate As Integer, ByVal Parity As System.IO.Ports.Parity, ByVal DataBits As Integer, ByVal StopBits As System.IO.Ports.StopBits, ByVal Handshake As System.IO.Ports.Handshake) As Boolean
 			mPortName = PortName
 			mBaudRate = BaudRate
+			mParity = Parity
+			mDataBits = DataBits
+			mStopBits = StopBits
+			mHandshake = Handshake
+			Return True
 		End Function
 		Public Function SetCommPort(ByVal PortName As String, ByVal BaudRate As Integer) As Boolean
 			Return SetCommPort(PortName, BaudRate, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One, IO.Ports.Handshake.None)
@@ -301,9 +310,8 @@ Namespace VisibilityStation
 							Logger.Log(LogLevel.Warning, "Printer Control unable to connect to the printer")
 							mTimerTimeoutMilliseconds = cPowerCycleWaitTime
 							' Waits up to cPowerCycleWaitTime (60 s) before the next connect
-							' attempt. StopEvent is not part of this wait, so a stop request can
-							' take this 60 s plus the 10 s sleep in ConnectToPrinter.
-							Dim Signaled As Boolean = mTimer.WaitOne(mTimerTimeoutMilliseconds, False)
+							' attempt, or until a stop is requested.
+							Dim Signaled As Boolean = StopEvent.WaitOne(mTimerTimeoutMilliseconds, False)
 						End If
 					Else
 						' Events are queued while disconnected and only drained here, all at once,
@@ -387,10 +395,10 @@ Namespace VisibilityStation
 				Connected = OpenConnection(mPortName, mBaudRate)
 			End If
 
-			' Marks Stopped and sleeps 10 s, so a failed attempt costs at least that long.
+			' Marks Stopped and waits 10 s, or until a stop is requested.
 			If Not Connected Then
 				SetState(CtrlState.Stopped)
-				Thread.Sleep(cPostPowerCycleWaitTime)
+				StopEvent.WaitOne(cPostPowerCycleWaitTime, False)
 				Return
 			End If
 
@@ -425,9 +433,9 @@ Namespace VisibilityStation
 			Else
 				mPrinter.Disconnect()
 			End If
-			' The serial link always uses 8 data bits, no parity and one stop bit. SetCommPort
-			' keeps only the port name and baud rate.
-			Return mPrinter.ConnectSerial(PortName, BaudRate, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+			' The serial link uses the settings SetCommPort keeps: 8 data bits, no parity and one
+			' stop bit unless it was given others.
+			Return mPrinter.ConnectSerial(PortName, BaudRate, mParity, mDataBits, mStopBits, mHandshake)
 		End Function
 
 		Private Sub DisconnectPrinter()

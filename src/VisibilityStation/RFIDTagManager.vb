@@ -58,7 +58,9 @@ Public Class RFIDTagManager
     Public Function Remove(TagId As String) As Boolean
         Dim result As Boolean = False
         Try
-            result = Me.mTagTimeoutRegister.Remove(TagId)
+            SyncLock (Me.mTimeoutLockObj)
+                result = Me.mTagTimeoutRegister.Remove(TagId)
+            End SyncLock
         Catch ex As Exception
             LogError(ex.ToString())
         End Try
@@ -118,7 +120,7 @@ Public Class RFIDTagManager
                     End If
                 Else
                     Me.mTagTimeoutRegister.Add(TagId, New TagRecord(TagId))
-                    result = 2
+                    result = 1
                 End If
             End SyncLock
         Catch ex As Exception

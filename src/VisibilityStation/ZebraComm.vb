@@ -16,7 +16,7 @@ Public Class ZebraComm
 
     Private Function CheckIsConnected() As Boolean
         Dim ErrMessage As String = Nothing
-        If ConnectorInstance.IsConnected Then
+        If ConnectorInstance IsNot Nothing AndAlso ConnectorInstance.IsConnected Then
             _IsConnected = CheckStatus(Me, ErrMessage)
             If Not _IsConnected Then
                 ' A failed status check closes the link, so it is never left open in an unusable
@@ -31,6 +31,7 @@ Public Class ZebraComm
     End Function
 
     Public Sub Connect(ByVal Connector As RenleTro.Communications.ByteStreamIO)
+        Disconnect()
         ConnectorInstance = Connector
 
         ' Handlers are attached before connecting so events raised while connecting are not
@@ -54,9 +55,9 @@ Public Class ZebraComm
         Return IsConnected
     End Function
 
-    Public Function ConnectSerial(ByVal ComPort As String, ByVal BaudRate As Integer, Optional ByVal Parity As System.IO.Ports.Parity = System.IO.Ports.Parity.None, Optional ByVal DataBits As Integer = 8, Optional ByVal StopBits As System.IO.Ports.StopBits = System.IO.Ports.StopBits.One) As Boolean
+    Public Function ConnectSerial(ByVal ComPort As String, ByVal BaudRate As Integer, Optional ByVal Parity As System.IO.Ports.Parity = System.IO.Ports.Parity.None, Optional ByVal DataBits As Integer = 8, Optional ByVal StopBits As System.IO.Ports.StopBits = System.IO.Ports.StopBits.One, Optional ByVal Handshake As System.IO.Ports.Handshake = System.IO.Ports.Handshake.None) As Boolean
         Disconnect()
-        Dim NewConnector = New RenleTro.Communications.SerialConnection(ComPort, BaudRate, Parity, DataBits, StopBits, System.IO.Ports.Handshake.None)
+        Dim NewConnector = New RenleTro.Communications.SerialConnection(ComPort, BaudRate, Parity, DataBits, StopBits, Handshake)
         Connect(NewConnector)
         Return IsConnected
     End Function
@@ -210,7 +211,8 @@ Public Class ZebraComm
     Dim StartedReading As StringBuilder = Nothing
     Dim PrinterConfig As StringBuilder = Nothing
     Dim HostStatus As String = Nothing
-    Dim ReplyQueue As New Queue(Of String)(100)
+    ' Filled on the connector's receive thread and read on the caller's, so every call is locked.
+    Dim ReplyQueue As Queue = Queue.Synchronized(New Queue(100))
 
     ''' <summary>
     ''' Exceptions from parsing are logged here so they never propagate back into the connector's

@@ -89,9 +89,7 @@ Public Class clsStation
         End Sub
         ''' <summary>
         ''' Maps one result row onto the fields. A null or missing column makes its cast throw, and
-        ''' that exception is logged and not rethrown. The caller then gets a partly filled Row: the
-        ''' fields read before the failure hold data, the rest keep their defaults, and
-        ''' alDisplayList stays Nothing because BuildDisplayList never runs.
+        ''' that exception is logged and thrown again, so no partly filled Row reaches a caller.
         ''' </summary>
         Public Sub New(ByVal rwStation As System.Data.DataRow)
             Try
@@ -155,18 +153,18 @@ Public Class clsStation
                 ' Now build data for the Display List (dispList) array list from db data
                 Me.BuildDisplayList()
             Catch ex As System.Exception
-                ' The error is logged and not raised, so a bad row cannot stop the lookup. Callers
-                ' must cope with missing values instead.
+                ' The error is logged and raised again, so a bad row is never passed on as valid.
                 liLogger.Log(Logger.LogLevel.ERROR, _
                              CLASS_NAME, _
                              "SYSTEM DATA RETRIEVED FROM CABINETTRACK:", _
                              "Exception occurred while creating clsStation.Row instance.", _
                              liEformat.FormatException(ex))
+                Throw
             End Try
         End Sub
         ''' <summary>
         ''' Fills alDisplayList from DisplayList_01 to DisplayList_20 in their numeric order, so a
-        ''' list index matches the item number less one, up to item 12.
+        ''' list index matches the item number less one.
         ''' </summary>
         Private Sub BuildDisplayList()
             Try
@@ -206,12 +204,8 @@ Public Class clsStation
                 Dim idx_08 As Integer = Me.alDisplayList.Add(Me.DisplayList_11)
                 If liString.IsEmpty(Me.DisplayList_12) Then Me.DisplayList_12 = String.Empty
                 Dim idx_09 As Integer = Me.alDisplayList.Add(Me.DisplayList_12)
-                ' Item 13 is added only when it has text. Every other item is always added. So the
-                ' list holds 20 entries normally and 19 when item 13 is empty, with items 14 to 20
-                ' moving down one position.
-                If Not (liString.IsEmpty(Me.DisplayList_13)) Then
-                    Dim idx_10 As Integer = Me.alDisplayList.Add(Me.DisplayList_13)
-                End If
+                If liString.IsEmpty(Me.DisplayList_13) Then Me.DisplayList_13 = String.Empty
+                Dim idx_10 As Integer = Me.alDisplayList.Add(Me.DisplayList_13)
                 If liString.IsEmpty(Me.DisplayList_14) Then Me.DisplayList_14 = String.Empty
                 Dim idx_11 As Integer = Me.alDisplayList.Add(Me.DisplayList_14)
                 If liString.IsEmpty(Me.DisplayList_15) Then Me.DisplayList_15 = String.Empty
@@ -296,9 +290,8 @@ Public Class clsStation
                              liEformat.FormatException(ex))
             End Try
 
-            ' This is Nothing when no row matched or when the query failed. A row with unreadable
-            ' columns still comes back as a partly filled Row, because the Row constructor handles
-            ' its own errors.
+            ' This is Nothing when no row matched, when the query failed or when the row had
+            ' unreadable columns.
             Return rtnStation
 
         End Function

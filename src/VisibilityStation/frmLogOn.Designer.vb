@@ -41,7 +41,7 @@ Partial Class frmLogOn
         Me.EnterIdLabel.Font = New System.Drawing.Font("Arial", 15.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.EnterIdLabel.Location = New System.Drawing.Point(14, 4)
         Me.EnterIdLabel.Name = "lblEnterID"
-        Me.EnterIdLabel.Size = New System.Drawing.Size(494, 43)
+        Me.EnterIdLabel.Size = New System.Drawing.Size(250, 43)
         Me.EnterIdLabel.TabIndex = 201
         Me.EnterIdLabel.Tag = "Enter your {0} ID"
         Me.EnterIdLabel.Text = "Enter your ID"
@@ -71,7 +71,7 @@ Partial Class frmLogOn
         'UserIdTextBox
         '
         Me.UserIdTextBox.Font = New System.Drawing.Font("Arial", 15.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.UserIdTextBox.Location = New System.Drawing.Point(447, 4)
+        Me.UserIdTextBox.Location = New System.Drawing.Point(270, 4)
         Me.UserIdTextBox.Name = "txtUserID"
         Me.UserIdTextBox.Size = New System.Drawing.Size(247, 43)
         Me.UserIdTextBox.TabIndex = 204

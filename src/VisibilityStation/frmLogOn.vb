@@ -68,7 +68,7 @@ Public Class frmLogOn
             End If
 
         Catch ex As Exception
-            LogError(LogLevel.Error, "Error in {0}.  Message: {1}", Me.Name, "Could not open", ex.Message)
+            LogError(LogLevel.Error, "Error in {0}.  Message: {1}: {2}", Me.Name, "Could not open", ex.Message)
         End Try
 
     End Sub
@@ -114,7 +114,7 @@ Public Class frmLogOn
             UserIdTextBox.SelectAll()
 
         Catch ex As Exception
-            LogError(LogLevel.Error, "Error in {0}.  Message: {1}", Me.Name, "Could not open", ex.Message)
+            LogError(LogLevel.Error, "Error in {0}.  Message: {1}: {2}", Me.Name, "Could not open", ex.Message)
         End Try
     End Sub
 
@@ -127,7 +127,7 @@ Public Class frmLogOn
             [Shared].RetryCount = 0
             NameValueLabel.Text = "-"
         Catch ex As Exception
-            LogError(LogLevel.Error, "Error in {0}.  Message: {1}", Me.Name, "Could not open", ex.Message)
+            LogError(LogLevel.Error, "Error in {0}.  Message: {1}: {2}", Me.Name, "Could not open", ex.Message)
         End Try
     End Sub
 

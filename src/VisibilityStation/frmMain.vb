@@ -103,6 +103,7 @@ Public Class frmMain
         If (commLayer IsNot Nothing) Then
             commLayer.SetIndicator(0)
             RemoveHandler commLayer.ConnectionStatusChanged, AddressOf commLayer_ConnectionStatusChanged
+            commLayer.Dispose()
         End If
 
         commLayer = Nothing
@@ -207,6 +208,7 @@ Public Class frmMain
                 End If
 
                 Thread.Sleep(500)
+                DestroyReaderUI()
                 m5e = Nothing
             End If
 
@@ -541,9 +543,7 @@ Public Class frmMain
 
                 ' The host connection is always rebuilt after the dialog closes, even when no host
                 ' setting changed.
-                If commLayer.IsConnected Then
-                    CabineTRACK_Disconnect()
-                End If
+                CabineTRACK_Disconnect()
 
                 CabineTRACK_Connect()
             End Using

@@ -595,13 +595,11 @@ Public Class frmMain_OLD
 
             'Restart the host monitoring if the host changed
             If App.Configuration.HostAddress <> strHostURL Then
-                ' The host is disabled and its options reset before deciding whether to tear it
-                ' down.
+                ' The host is disabled and its options reset, then torn down and rebuilt for the
+                ' new address.
                 [Shared].Host.Disable(1000)
                 [Shared].Host.SetOptions(False, False, True)
-                If [Shared].Host.IsEnabled Then
-                    StopMonitoring()
-                End If
+                StopMonitoring()
                 StartMonitoring()
             End If
 

@@ -39,8 +39,10 @@ Partial Public Class frmProcess
                 Dim d As M5eControl.ConnectionStatusChangedDelegate
                 d = New M5eControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged)
                 ' Re-enters this handler on the UI thread without waiting. The reader's thread
-                ' returns at once, and the label and flag updates happen on the second call.
+                ' returns at once, and the label, flag and host status updates happen on the second
+                ' call.
                 Me.BeginInvoke(d, New Object() {connected})
+                Return
             ElseIf (connected) Then
                 StatusLabelSecondary.Text = "Connection Status: Connected"
                 StatusLabelSecondary.ForeColor = Color.Green
@@ -118,7 +120,7 @@ Partial Public Class frmProcess
     ' -[Private State Machine Functions] - '
     Private Sub ApplyAntennaSetting()
         Try
-            If Not (_readerState = M5eControl.CtrlState.Idle) Then
+            If (_readerState = M5eControl.CtrlState.Idle) Then
                 _reader.SetIndicator(M5eControl.ActivityState.IDLE)
             End If
         Catch ex As Exception

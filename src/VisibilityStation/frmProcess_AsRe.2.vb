@@ -59,7 +59,7 @@ Partial Public Class frmProcess_AsRe
         Try
             Dim sw As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
             DisconnectReader()
-            UnregisterHostEvents()
+            If (Not mHostCtrl Is Nothing) Then UnregisterHostEvents()
 
             If (Not App2.Shared.Printer Is Nothing) Then
                 SubscribePrinterStatus()

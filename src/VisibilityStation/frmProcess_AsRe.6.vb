@@ -112,6 +112,7 @@ Partial Public Class frmProcess_AsRe
                 End If
 
                 System.Threading.Thread.Sleep(250)
+                AttachReaderEventsFallback()
                 'Delete the gun
                 _m5eReader = Nothing
             End If
@@ -211,6 +212,7 @@ Partial Public Class frmProcess_AsRe
                 ' Reader events may arrive on another thread. This re-posts the call to the UI
                 ' thread without waiting, since the status label may only be changed there.
                 Me.BeginInvoke(New M5eControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged), New Object() {connected})
+                Return
             ElseIf connected Then
                 Me.StatusLabel.Text = CabineTRACK.Omega.BusinessLogic.Culture.GetFeedbackText("readerc")
                 Me.StatusLabel.ForeColor = System.Drawing.Color.Lime

@@ -118,13 +118,15 @@ Public Class frmReasonWhy
         Try
             If Me.WhyTextBox.Text.Trim() > "" Then
                 For Each sLvItm As ListViewItem In ReasonsListView.Items
-                    ' The match is exact and untrimmed, and earlier matches stay selected. For
-                    ' example, typing 12 selects code 1 on the first key and code 12 on the
-                    ' second, leaving two rows selected for OK.
+                    ' The match is exact and untrimmed. Rows that do not match are deselected, so
+                    ' only the code as typed so far stays selected for OK.
                     If sLvItm.SubItems(0).Text = Me.WhyTextBox.Text Then
                         sLvItm.Checked = True
                         sLvItm.Selected = True
                         ReasonsListView.EnsureVisible(sLvItm.Index)
+                    Else
+                        sLvItm.Checked = False
+                        sLvItm.Selected = False
                     End If
                 Next
             End If
