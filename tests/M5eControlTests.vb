@@ -80,6 +80,7 @@ Public Class M5eControlTests
                                                   response.Set()
                                               End Sub
         Connect("E2003412AB000000")
+        Assert.False(response.WaitOne(700))
         mReader.StartWriteTag(5000, {&H4F4DUS, 0, 0, &H42US})
         Assert.True(response.WaitOne(5000))
         Assert.True(ok, message)
