@@ -31,6 +31,8 @@ Public Class ZebraComm
     End Function
 
     Public Sub Connect(ByVal Connector As RenleTro.Communications.ByteStreamIO)
+        ' Dropping the old connector first removes its handlers, so two connectors never feed the
+        ' same queue.
         Disconnect()
         ConnectorInstance = Connector
 
@@ -47,16 +49,12 @@ Public Class ZebraComm
     End Sub
 
     Public Function ConnectEthernet(ByVal IPAddress As String, Optional ByVal Port As Integer = DEFAULT_PORT) As Boolean
-        ' Dropping the old connector first removes its handlers, so two connectors never feed the
-        ' same queue.
-        Disconnect()
         Dim NewConnector = New RenleTro.Communications.EthernetConnection(IPAddress, Port)
         Connect(NewConnector)
         Return IsConnected
     End Function
 
     Public Function ConnectSerial(ByVal ComPort As String, ByVal BaudRate As Integer, Optional ByVal Parity As System.IO.Ports.Parity = System.IO.Ports.Parity.None, Optional ByVal DataBits As Integer = 8, Optional ByVal StopBits As System.IO.Ports.StopBits = System.IO.Ports.StopBits.One, Optional ByVal Handshake As System.IO.Ports.Handshake = System.IO.Ports.Handshake.None) As Boolean
-        Disconnect()
         Dim NewConnector = New RenleTro.Communications.SerialConnection(ComPort, BaudRate, Parity, DataBits, StopBits, Handshake)
         Connect(NewConnector)
         Return IsConnected
