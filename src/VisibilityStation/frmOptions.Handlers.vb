@@ -38,7 +38,7 @@ Partial Public Class frmOptions
 
     Private Sub UpdateButtonStates(ByVal selectedButton As Button)
         ' Every control in the panel must be a Button, or this loop throws.
-        For Each layoutButton As Button In ButtonLayoutPanel.Controls
+        For Each layoutButton As Button In tlpMenu.Controls
             layoutButton.BackColor = Color.LightGray
         Next
         If Not selectedButton Is Nothing Then
@@ -53,30 +53,30 @@ Partial Public Class frmOptions
     End Function
 
     Private Sub ApplyToggleState(ByVal sender As Object, ByVal e As EventArgs)
-        If AutoConnectCheckBox.Checked Then
-            AutoConnectCheckBox.ImageIndex = App2.EmbeddedResourceReader.ReadInt32(5612)
+        If cbEnableVerboseLogging.Checked Then
+            cbEnableVerboseLogging.ImageIndex = App2.EmbeddedResourceReader.ReadInt32(5612)
         Else
-            AutoConnectCheckBox.ImageIndex = App2.EmbeddedResourceReader.ReadInt32(5616)
+            cbEnableVerboseLogging.ImageIndex = App2.EmbeddedResourceReader.ReadInt32(5616)
         End If
     End Sub
 
     Private Sub OnConfigTextChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim senderBox As TextBox = DirectCast(sender, TextBox)
-        KeyboardButton.ReadOnlyTextBox = sender
+        oskbOptions.ReadOnlyTextBox = sender
     End Sub
 
 
     Private Sub PositionKeyboardButton(ByVal sender As Object, ByVal e As EventArgs)
         ' Opens under the form, e.g. Top 100 and Height 400 give 500.
-        KeyboardButton.SetKeyboardLocation(Left, Top + Height)
+        oskbOptions.SetKeyboardLocation(Left, Top + Height)
     End Sub
 
     Private Sub ApplyOptionsAndConnect(ByVal sender As Object, ByVal e As EventArgs)
         Try
             ' Blank or whitespace-only input keeps the saved key; otherwise the untrimmed text is
             ' stored and written.
-            If ConfigValueTextBox.Text.Trim() <> "" Then
-                App.Configuration.LicenseKey = ConfigValueTextBox.Text
+            If txtLicenseKey.Text.Trim() <> "" Then
+                App.Configuration.LicenseKey = txtLicenseKey.Text
                 App.Configuration.Write()
             End If
             ' The old reader is closed and released before a new one is made for the saved reader,

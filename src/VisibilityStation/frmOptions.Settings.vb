@@ -29,31 +29,31 @@ Partial Public Class frmOptions
 #End Region
 
     ''' <summary>
-    ''' Pages are enabled only while _initialized is False.
+    ''' Pages are enabled only while _viewOnly is False.
     ''' </summary>
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
         MyBase.OnLoad(e)
-        ShortcutLabel.Text = "" & My.Application.Info.Version.ToString()
+        lblVersion.Text = "" & My.Application.Info.Version.ToString()
 
-        For Each c As Control In OptionsTabControl.TabPages
-            c.Enabled = (_initialized = False)
+        For Each c As Control In tbcOptions.TabPages
+            c.Enabled = (_viewOnly = False)
         Next
 
-        ' SelectTab skips a page equal to _licenseTab, so clearing it here makes sure the first
+        ' SelectTab skips a page equal to _selectedTab, so clearing it here makes sure the first
         ' selection below always takes effect.
-        _licenseTab = Nothing
-        ' ShowLicenseTab picks which side button, and its page, is active on open: AlternateButton
-        ' when set, DefaultButton otherwise.
+        _selectedTab = Nothing
+        ' ShowLicenseTab picks which side button, and its page, is active on open: btnActivation
+        ' when set, btnGeneral otherwise.
         If Not ShowLicenseTab Then
-            Call UpdateButtonStates(DefaultButton)
-            Call SelectTabForButton(DefaultButton)
+            Call UpdateButtonStates(btnGeneral)
+            Call SelectTabForButton(btnGeneral)
         Else
-            Call UpdateButtonStates(AlternateButton)
-            Call SelectTabForButton(AlternateButton)
+            Call UpdateButtonStates(btnActivation)
+            Call SelectTabForButton(btnActivation)
         End If
 
         Call LoadListItems()
-        Call ColorComboBox.Items.Clear()
+        Call cboRG900SerialNumber.Items.Clear()
         Dim locDevices As List(Of FTDI.DeviceInfo) = Nothing
         Dim locStatus As FTDI.StatusCode = FTDI.StatusCode.FT_OK
         ' Only FT2232H devices are listed, by serial number. Each add also selects the new item,
@@ -61,7 +61,7 @@ Partial Public Class frmOptions
         If FTDI.GetDeviceInfoList(locDevices, locStatus) Then
             For Each devInfo As FTDI.DeviceInfo In locDevices
                 If devInfo.ID = FTDI.DeviceID.FTDI2232H Then
-                    ColorComboBox.SelectedIndex = ColorComboBox.Items.Add(devInfo.SerialNumber)
+                    cboRG900SerialNumber.SelectedIndex = cboRG900SerialNumber.Items.Add(devInfo.SerialNumber)
                 End If
             Next
         End If
@@ -84,19 +84,19 @@ Partial Public Class frmOptions
         Call Array.Sort(locNames, StringComparer.CurrentCulture)
     End Sub
 
-    Private Sub SaveSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSetNewPassword_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' The stored admin password is a hash, so the entered current password is hashed before
         ' comparing. A wrong current password or a mismatched confirmation leaves the setting
         ' unchanged.
-        If PasswordHasher.HashPassword(ApiKeyTextBox.Text) = App.Configuration.Password Then
-            If NewValueTextBox.Text = ConfirmValueTextBox.Text Then
-                App.Configuration.Password = PasswordHasher.HashPassword(NewValueTextBox.Text)
+        If PasswordHasher.HashPassword(txtCurrentPassword.Text) = App.Configuration.Password Then
+            If txtNewPassword1.Text = txtNewPassword2.Text Then
+                App.Configuration.Password = PasswordHasher.HashPassword(txtNewPassword1.Text)
                 Dim locSaved As Boolean = App.Configuration.Write()
                 ' The password fields are cleared once the new hash has been stored.
-                ApiKeyTextBox.Text = Nothing
-                NewValueTextBox.Text = Nothing
-                ConfirmValueTextBox.Text = Nothing
+                txtCurrentPassword.Text = Nothing
+                txtNewPassword1.Text = Nothing
+                txtNewPassword2.Text = Nothing
             Else
                 Call MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
             End If
@@ -110,11 +110,11 @@ Partial Public Class frmOptions
 
     End Sub
 
-    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' On failed validation the dialog stays open and nothing is saved.
         If ValidateInputs() Then
             Call SaveSettings()
-            Call KeyboardButton.HideKeyboard()
+            Call oskbOptions.HideKeyboard()
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             ' The reader connection is closed on both OK and Cancel before the reference is
             ' dropped.
@@ -125,8 +125,8 @@ Partial Public Class frmOptions
         End If
     End Sub
 
-    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Call KeyboardButton.HideKeyboard()
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Call oskbOptions.HideKeyboard()
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         If mReaderLicChk IsNot Nothing Then
             If mReaderLicChk.IsConnected Then
@@ -153,15 +153,15 @@ Partial Public Class frmOptions
     ''' </summary>
     Private Sub LoadSettingsIntoControls()
 
-        Me._formValidator.AddTextBoxStringValidation(LanguageTextBox, App.Configuration.HostIPAdrs)
-        AutoConnectCheckBox.Checked = App.Configuration.VerboseLoggingEnabled
-        AutoHideCheckBox.Checked = App.Configuration.RunStationAsReWMJ
+        Me._formValidator.AddTextBoxStringValidation(txtHostIPAdrs, App.Configuration.HostIPAdrs)
+        cbEnableVerboseLogging.Checked = App.Configuration.VerboseLoggingEnabled
+        chkReWMJ.Checked = App.Configuration.RunStationAsReWMJ
         ' FindStringExact returns -1 when the saved serial number is not among the listed devices,
         ' which clears the selection.
-        ColorComboBox.SelectedIndex = ColorComboBox.FindStringExact(App.Configuration.RG900_SerialNumber)
+        cboRG900SerialNumber.SelectedIndex = cboRG900SerialNumber.FindStringExact(App.Configuration.RG900_SerialNumber)
         ' The host timeout is accepted only as an integer from 1 to 1000000.
-        Me._formValidator.AddTextBoxIntegerValidation(HostTextBox, App.Configuration.RG900_TxPower_dBm, 1.0, 1000000.0, 0, False, True)
-        ShowWarningsCheckBox.Checked = App.Configuration.UseMultiAntenna
+        Me._formValidator.AddTextBoxIntegerValidation(txtRG900Power, App.Configuration.RG900_TxPower_dBm, 1.0, 1000000.0, 0, False, True)
+        cbxUseMultiAntenna.Checked = App.Configuration.UseMultiAntenna
 
     End Sub
 
@@ -171,8 +171,8 @@ Partial Public Class frmOptions
     Private Sub LoadServerSettings()
 
         Try
-            IntervalTextBox.Text = App.Configuration.ActivationKey
-            ConfigValueTextBox.Text = App.Configuration.LicenseKey
+            txtActivationCode.Text = App.Configuration.ActivationKey
+            txtLicenseKey.Text = App.Configuration.LicenseKey
 
         Catch generalException As Exception
             ' A failure reading the server values is reported to the user instead of being thrown.
@@ -188,21 +188,21 @@ Partial Public Class frmOptions
 
         ' Fields are checked in order and the first failure stops the check, so only one field is
         ' reported at a time.
-        If Me._formValidator.Validate(LanguageTextBox) = False Then
+        If Me._formValidator.Validate(txtHostIPAdrs) = False Then
             Dim locResult As System.Windows.Forms.DialogResult = MessageBox.Show("", "", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
 
             ' Select the tab with the errors
-            OptionsTabControl.SelectedTab = OptionsTabControl.TabPages("")
-            LanguageTextBox.Focus()
+            tbcOptions.SelectedTab = tbcOptions.TabPages("")
+            txtHostIPAdrs.Focus()
             Return False
         End If
 
-        If Me._formValidator.Validate(HostTextBox) = False Then
+        If Me._formValidator.Validate(txtRG900Power) = False Then
             Dim locResult As System.Windows.Forms.DialogResult = MessageBox.Show("", "", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
 
             ' Select the tab with the errors
-            OptionsTabControl.SelectedTab = OptionsTabControl.TabPages("")
-            HostTextBox.Focus()
+            tbcOptions.SelectedTab = tbcOptions.TabPages("")
+            txtRG900Power.Focus()
             Return False
         End If
 
@@ -215,13 +215,13 @@ Partial Public Class frmOptions
     ''' </summary>
     Private Sub SaveSettings()
 
-        App.Configuration.HostIPAdrs = LanguageTextBox.Text
-        App.Configuration.VerboseLoggingEnabled = AutoConnectCheckBox.Checked
-        App.Configuration.RunStationAsReWMJ = AutoHideCheckBox.Checked
-        App.Configuration.RG900_SerialNumber = ColorComboBox.Text
+        App.Configuration.HostIPAdrs = txtHostIPAdrs.Text
+        App.Configuration.VerboseLoggingEnabled = cbEnableVerboseLogging.Checked
+        App.Configuration.RunStationAsReWMJ = chkReWMJ.Checked
+        App.Configuration.RG900_SerialNumber = cboRG900SerialNumber.Text
         ' CInt depends on ValidateInputs having already accepted this text as an integer in range.
-        App.Configuration.RG900_TxPower_dBm = CInt(HostTextBox.Text)
-        App.Configuration.UseMultiAntenna = ShowWarningsCheckBox.Checked
+        App.Configuration.RG900_TxPower_dBm = CInt(txtRG900Power.Text)
+        App.Configuration.UseMultiAntenna = cbxUseMultiAntenna.Checked
         App.Configuration.Write()
 
     End Sub
@@ -230,7 +230,7 @@ Partial Public Class frmOptions
         If locButton Is Nothing Then Exit Sub
 
         ' The page name is the button name without its first three characters.
-        Dim locTabPage As TabPage = TryCast(FindControlByName(Me.OptionsTabControl, "" & locButton.Name.Substring(3)), TabPage)
+        Dim locTabPage As TabPage = TryCast(FindControlByName(Me.tbcOptions, "" & locButton.Name.Substring(3)), TabPage)
 
         Call SelectTab(locTabPage, locButton)
 
@@ -240,24 +240,24 @@ Partial Public Class frmOptions
 
         If tabPage Is Nothing Then Exit Sub
 
-        If Object.Equals(tabPage, _licenseTab) Then
+        If Object.Equals(tabPage, _selectedTab) Then
             Exit Sub
         End If
 
         ' The selected page is remembered so reselecting it returns early.
-        Me.OptionsTabControl.SelectedTab = tabPage
-        _licenseTab = tabPage
+        Me.tbcOptions.SelectedTab = tabPage
+        _selectedTab = tabPage
 
         ' When no button is passed, as from the validator, the button is looked up from the page
         ' so the title still matches.
         If locButton Is Nothing Then
-            locButton = FindButtonByName(ButtonLayoutPanel, FormatTabTitle(tabPage))
+            locButton = FindButtonByName(tlpMenu, FormatTabTitle(tabPage))
         End If
 
         If locButton IsNot Nothing Then
-            TitleLabel.Text = locButton.Text & ""
+            lblOptionName.Text = locButton.Text & ""
         Else
-            TitleLabel.Text = ""
+            lblOptionName.Text = ""
         End If
 
     End Sub

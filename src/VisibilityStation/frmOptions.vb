@@ -69,8 +69,8 @@ Partial Public Class frmOptions
     ''' <summary>
     ''' Stays Nothing until a tab page is assigned to it.
     ''' </summary>
-    Private _licenseTab As System.Windows.Forms.TabPage = Nothing
-    Private _initialized As Boolean = True
+    Private _selectedTab As System.Windows.Forms.TabPage = Nothing
+    Private _viewOnly As Boolean = True
 
     ' added ReaderLicense check Bug #196 
     Private _formValidator As FormValidator
@@ -90,23 +90,23 @@ Partial Public Class frmOptions
 
         ' This call is required by the designer.
         InitializeComponent()
-        ' The ViewOnly flag is stored in _initialized. While InitializeComponent runs, the field
+        ' The ViewOnly flag is stored in _viewOnly. While InitializeComponent runs, the field
         ' still holds its True default, and this line replaces it.
-        _initialized = ViewOnly
+        _viewOnly = ViewOnly
         ' Add any initialization after the InitializeComponent() call.
-        AddHandler SaveButton.Click, AddressOf OkButton_Click
-        AddHandler ResetButton.Click, AddressOf CancelButton_Click
-        AddHandler CancelButton.Click, AddressOf SaveSettings_Click
-        AddHandler ApplyButton.Click, AddressOf ApplyOptionsAndConnect
-        AddHandler BrowseButton.Click, AddressOf HandleNoOpClick
-        AddHandler DetectButton.Click, AddressOf HandleNoOpClick
-        For Each menuButton As Button In {AlternateButton, HelpButton, TestButton, DefaultButton}
+        AddHandler btnOK.Click, AddressOf btnOK_Click
+        AddHandler btnCancel.Click, AddressOf btnCancel_Click
+        AddHandler btnSetNewPassword.Click, AddressOf btnSetNewPassword_Click
+        AddHandler btnCheckLicense.Click, AddressOf ApplyOptionsAndConnect
+        AddHandler btnSetNewPassword2.Click, AddressOf HandleNoOpClick
+        AddHandler btnSQLTest.Click, AddressOf HandleNoOpClick
+        For Each menuButton As Button In {btnActivation, btnSecurity, btnRG900RFID, btnGeneral}
             AddHandler menuButton.Click, AddressOf HandleButtonClick
         Next
-        AddHandler AutoConnectCheckBox.CheckedChanged, AddressOf ApplyToggleState
-        AddHandler ShowWarningsCheckBox.CheckedChanged, AddressOf ApplyCheckBoxChoice
-        AddHandler AutoHideCheckBox.CheckedChanged, AddressOf ApplyCheckBoxChoice
-        For Each box As TextBox In {LanguageTextBox, HostTextBox, ConfigValueTextBox, IntervalTextBox, ApiKeyTextBox, NewValueTextBox, ConfirmValueTextBox}
+        AddHandler cbEnableVerboseLogging.CheckedChanged, AddressOf ApplyToggleState
+        AddHandler cbxUseMultiAntenna.CheckedChanged, AddressOf ApplyCheckBoxChoice
+        AddHandler chkReWMJ.CheckedChanged, AddressOf ApplyCheckBoxChoice
+        For Each box As TextBox In {txtHostIPAdrs, txtRG900Power, txtLicenseKey, txtActivationCode, txtCurrentPassword, txtNewPassword1, txtNewPassword2}
             AddHandler box.Enter, AddressOf OnConfigTextChanged
         Next
         AddHandler Me.Move, AddressOf PositionKeyboardButton
