@@ -22,12 +22,12 @@ Public Class ProcessTests
                 form.Show()
                 Assert.True(Stations.WaitFor(Function() stations.Received().Contains("OBSERVATION station=1 tag=1234")))
                 Assert.Contains("CARGO omega=1234", stations.Received())
-                Assert.Equal("", form.DetailLabel2.Text)
+                Assert.Equal("", form.lblError.Text)
 
                 IO.File.WriteAllText(stations.Field, "4F4D0000000000000000000000009999")
-                Assert.True(Stations.WaitFor(Function() form.DetailLabel2.Text = "Unable to save cargo for tag 9999"))
-                Assert.True(form.ContentPanel.Visible)
-                form.ActionButton.PerformClick()
+                Assert.True(Stations.WaitFor(Function() form.lblError.Text = "Unable to save cargo for tag 9999"))
+                Assert.True(form.pnlErrorMsg.Visible)
+                form.btnExit.PerformClick()
                 Assert.True(Stations.WaitFor(Function() Not form.Visible))
             End Using
             host.Dispose()

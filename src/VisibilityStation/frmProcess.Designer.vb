@@ -7,143 +7,143 @@ Partial Public Class frmProcess
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me._components = New System.ComponentModel.Container()
-        Me.StatusStrip = New System.Windows.Forms.StatusStrip()
-        Me.StatusLabelPrimary = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.StatusLabelSecondary = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.StatusLabelTertiary = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.HostStatusLabel = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.InfoLabel = New System.Windows.Forms.Label()
-        Me.HeaderLabel = New System.Windows.Forms.Label()
-        Me.ActionButton = New System.Windows.Forms.Button()
-        Me.DetailLabel3 = New System.Windows.Forms.Label()
-        Me.ContentPanel = New System.Windows.Forms.Panel()
-        Me.DetailLabel2 = New System.Windows.Forms.Label()
-        Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
-        Me.PollTimer = New System.Windows.Forms.Timer(Me._components)
-        Me.AnimationTimer = New System.Windows.Forms.Timer(Me._components)
-        Me.StatusStrip.SuspendLayout()
-        Me.ContentPanel.SuspendLayout()
+        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
+        Me.sslblRFID = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.ssReaderStatus = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.sslblHost = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.ssHostStatus = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.lblStation = New System.Windows.Forms.Label()
+        Me.lblMsg = New System.Windows.Forms.Label()
+        Me.btnExit = New System.Windows.Forms.Button()
+        Me.lblVersion = New System.Windows.Forms.Label()
+        Me.pnlErrorMsg = New System.Windows.Forms.Panel()
+        Me.lblError = New System.Windows.Forms.Label()
+        Me.tmrFlash = New System.Windows.Forms.Timer(Me._components)
+        Me.tmrMsg = New System.Windows.Forms.Timer(Me._components)
+        Me.tmrErrorFlash = New System.Windows.Forms.Timer(Me._components)
+        Me.StatusStrip1.SuspendLayout()
+        Me.pnlErrorMsg.SuspendLayout()
         Me.SuspendLayout()
         '
-        'StatusStrip
+        'StatusStrip1
         '
-        Me.StatusStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.StatusLabelPrimary, Me.StatusLabelSecondary, Me.StatusLabelTertiary, Me.HostStatusLabel})
-        Me.StatusStrip.Location = New System.Drawing.Point(0, 538)
-        Me.StatusStrip.Name = "StatusStrip"
-        Me.StatusStrip.Size = New System.Drawing.Size(800, 22)
-        Me.StatusStrip.TabIndex = 0
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sslblRFID, Me.ssReaderStatus, Me.sslblHost, Me.ssHostStatus})
+        Me.StatusStrip1.Location = New System.Drawing.Point(0, 538)
+        Me.StatusStrip1.Name = "StatusStrip1"
+        Me.StatusStrip1.Size = New System.Drawing.Size(800, 22)
+        Me.StatusStrip1.TabIndex = 0
         '
-        'StatusLabelPrimary
+        'sslblRFID
         '
-        Me.StatusLabelPrimary.Name = "StatusLabelPrimary"
-        Me.StatusLabelPrimary.Text = "RFID:"
+        Me.sslblRFID.Name = "sslblRFID"
+        Me.sslblRFID.Text = "RFID:"
         '
-        'StatusLabelSecondary
+        'ssReaderStatus
         '
-        Me.StatusLabelSecondary.Name = "StatusLabelSecondary"
-        Me.StatusLabelSecondary.Text = "Connection Status: Not Connected"
+        Me.ssReaderStatus.Name = "ssReaderStatus"
+        Me.ssReaderStatus.Text = "Connection Status: Not Connected"
         '
-        'StatusLabelTertiary
+        'sslblHost
         '
-        Me.StatusLabelTertiary.Name = "StatusLabelTertiary"
-        Me.StatusLabelTertiary.Text = "Host:"
+        Me.sslblHost.Name = "sslblHost"
+        Me.sslblHost.Text = "Host:"
         '
-        'HostStatusLabel
+        'ssHostStatus
         '
-        Me.HostStatusLabel.Name = "HostStatusLabel"
-        Me.HostStatusLabel.Text = "Vibration - OFFLINE"
+        Me.ssHostStatus.Name = "ssHostStatus"
+        Me.ssHostStatus.Text = "Vibration - OFFLINE"
         '
-        'InfoLabel
+        'lblStation
         '
-        Me.InfoLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Bold)
-        Me.InfoLabel.Location = New System.Drawing.Point(12, 9)
-        Me.InfoLabel.Name = "InfoLabel"
-        Me.InfoLabel.Size = New System.Drawing.Size(776, 30)
-        Me.InfoLabel.TabIndex = 1
-        Me.InfoLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblStation.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Bold)
+        Me.lblStation.Location = New System.Drawing.Point(12, 9)
+        Me.lblStation.Name = "lblStation"
+        Me.lblStation.Size = New System.Drawing.Size(776, 30)
+        Me.lblStation.TabIndex = 1
+        Me.lblStation.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'HeaderLabel
+        'lblMsg
         '
-        Me.HeaderLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
-        Me.HeaderLabel.Location = New System.Drawing.Point(12, 450)
-        Me.HeaderLabel.Name = "HeaderLabel"
-        Me.HeaderLabel.Size = New System.Drawing.Size(660, 30)
-        Me.HeaderLabel.TabIndex = 2
+        Me.lblMsg.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
+        Me.lblMsg.Location = New System.Drawing.Point(12, 450)
+        Me.lblMsg.Name = "lblMsg"
+        Me.lblMsg.Size = New System.Drawing.Size(660, 30)
+        Me.lblMsg.TabIndex = 2
         '
-        'ActionButton
+        'btnExit
         '
-        Me.ActionButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
-        Me.ActionButton.Location = New System.Drawing.Point(688, 485)
-        Me.ActionButton.Name = "ActionButton"
-        Me.ActionButton.Size = New System.Drawing.Size(100, 45)
-        Me.ActionButton.TabIndex = 3
-        Me.ActionButton.Text = "Exit"
+        Me.btnExit.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
+        Me.btnExit.Location = New System.Drawing.Point(688, 485)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(100, 45)
+        Me.btnExit.TabIndex = 3
+        Me.btnExit.Text = "Exit"
         '
-        'DetailLabel3
+        'lblVersion
         '
-        Me.DetailLabel3.AutoSize = True
-        Me.DetailLabel3.Location = New System.Drawing.Point(12, 510)
-        Me.DetailLabel3.Name = "DetailLabel3"
-        Me.DetailLabel3.TabIndex = 4
+        Me.lblVersion.AutoSize = True
+        Me.lblVersion.Location = New System.Drawing.Point(12, 510)
+        Me.lblVersion.Name = "lblVersion"
+        Me.lblVersion.TabIndex = 4
         '
-        'ContentPanel
+        'pnlErrorMsg
         '
-        Me.ContentPanel.BackColor = System.Drawing.Color.Red
-        Me.ContentPanel.Controls.Add(Me.DetailLabel2)
-        Me.ContentPanel.Location = New System.Drawing.Point(100, 150)
-        Me.ContentPanel.Name = "ContentPanel"
-        Me.ContentPanel.Size = New System.Drawing.Size(600, 160)
-        Me.ContentPanel.TabIndex = 5
-        Me.ContentPanel.Visible = False
+        Me.pnlErrorMsg.BackColor = System.Drawing.Color.Red
+        Me.pnlErrorMsg.Controls.Add(Me.lblError)
+        Me.pnlErrorMsg.Location = New System.Drawing.Point(100, 150)
+        Me.pnlErrorMsg.Name = "pnlErrorMsg"
+        Me.pnlErrorMsg.Size = New System.Drawing.Size(600, 160)
+        Me.pnlErrorMsg.TabIndex = 5
+        Me.pnlErrorMsg.Visible = False
         '
-        'DetailLabel2
+        'lblError
         '
-        Me.DetailLabel2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.DetailLabel2.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Bold)
-        Me.DetailLabel2.Name = "DetailLabel2"
-        Me.DetailLabel2.TabIndex = 0
-        Me.DetailLabel2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblError.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblError.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Bold)
+        Me.lblError.Name = "lblError"
+        Me.lblError.TabIndex = 0
+        Me.lblError.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'RefreshTimer
+        'tmrFlash
         '
-        Me.RefreshTimer.Interval = 500
+        Me.tmrFlash.Interval = 500
         '
-        'PollTimer
+        'tmrMsg
         '
-        Me.PollTimer.Interval = 1000
+        Me.tmrMsg.Interval = 1000
         '
-        'AnimationTimer
+        'tmrErrorFlash
         '
-        Me.AnimationTimer.Interval = 500
+        Me.tmrErrorFlash.Interval = 500
         '
         'frmProcess
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(800, 560)
-        Me.Controls.Add(Me.ContentPanel)
-        Me.Controls.Add(Me.DetailLabel3)
-        Me.Controls.Add(Me.ActionButton)
-        Me.Controls.Add(Me.HeaderLabel)
-        Me.Controls.Add(Me.InfoLabel)
-        Me.Controls.Add(Me.StatusStrip)
+        Me.Controls.Add(Me.pnlErrorMsg)
+        Me.Controls.Add(Me.lblVersion)
+        Me.Controls.Add(Me.btnExit)
+        Me.Controls.Add(Me.lblMsg)
+        Me.Controls.Add(Me.lblStation)
+        Me.Controls.Add(Me.StatusStrip1)
         Me.Name = "frmProcess"
         Me.Text = "Process - Station "
-        Me.StatusStrip.ResumeLayout(False)
-        Me.StatusStrip.PerformLayout()
-        Me.ContentPanel.ResumeLayout(False)
+        Me.StatusStrip1.ResumeLayout(False)
+        Me.StatusStrip1.PerformLayout()
+        Me.pnlErrorMsg.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
         AddHandler Me.Load, AddressOf Me.OnFormLoad
         AddHandler Me.Shown, AddressOf Me.HandleShown
         AddHandler Me.FormClosing, AddressOf Me.HandleFormClosing
-        AddHandler Me.StatusLabelSecondary.Click, AddressOf Me.OnStatusLabelClick
-        AddHandler Me.ContentPanel.Click, AddressOf Me.ResetStatusDisplay
-        AddHandler Me.DetailLabel2.Click, AddressOf Me.ResetStatusDisplay
-        AddHandler Me.ActionButton.Click, AddressOf Me.HandleExitClick
-        AddHandler Me.RefreshTimer.Tick, AddressOf Me.HandleRefreshTick
-        AddHandler Me.PollTimer.Tick, AddressOf Me.HandlePollTick
-        AddHandler Me.AnimationTimer.Tick, AddressOf Me.HandlePanelTick
+        AddHandler Me.ssReaderStatus.Click, AddressOf Me.OnStatusLabelClick
+        AddHandler Me.pnlErrorMsg.Click, AddressOf Me.ResetStatusDisplay
+        AddHandler Me.lblError.Click, AddressOf Me.ResetStatusDisplay
+        AddHandler Me.btnExit.Click, AddressOf Me.HandleExitClick
+        AddHandler Me.tmrFlash.Tick, AddressOf Me.HandleFlashTick
+        AddHandler Me.tmrMsg.Tick, AddressOf Me.HandlePollTick
+        AddHandler Me.tmrErrorFlash.Tick, AddressOf Me.HandlePanelTick
     End Sub
 
 End Class

@@ -8,8 +8,8 @@ Partial Public Class frmProcess
 
     Private Sub OnFormLoad(sender As Object, e As EventArgs)
         Try
-            InfoLabel.Text = App2.[Shared].LastScan & "5618" & App2.[Shared].LastRecord
-            DetailLabel3.Text = "Version " & My.Application.Info.Version.ToString
+            lblStation.Text = App2.[Shared].LastScan & "5618" & App2.[Shared].LastRecord
+            lblVersion.Text = "Version " & My.Application.Info.Version.ToString
 
             'Legacy Layer 2 Code
             InitLegacySwitch()
@@ -38,7 +38,7 @@ Partial Public Class frmProcess
             End If
 
             'Calibration
-            ContentPanel.Visible = (App.Configuration.TraqDeviceCalOnStartup <> 0)
+            pnlErrorMsg.Visible = (App.Configuration.TraqDeviceCalOnStartup <> 0)
         Catch ex As Exception
             ' Any failure skips every later startup step. The error is only logged at Warn level
             ' and the form stays open.

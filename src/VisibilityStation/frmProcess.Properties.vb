@@ -15,60 +15,6 @@ Partial Public Class frmProcess
 
 #Region " Designer Variables "
 
-    Friend WithEvents StatusStrip As StatusStrip
-    Friend WithEvents StatusLabelPrimary As ToolStripStatusLabel
-    Friend WithEvents StatusLabelSecondary As ToolStripStatusLabel
-    Friend WithEvents StatusLabelTertiary As ToolStripStatusLabel
-    Friend WithEvents HostStatusLabel As ToolStripStatusLabel
-    Friend WithEvents InfoLabel As Label
-    Friend WithEvents RefreshTimer As Timer
-    Friend WithEvents PollTimer As Timer
-    Friend WithEvents HeaderLabel As Label
-    Friend WithEvents ActionButton As Button
-    Friend WithEvents DetailLabel3 As Label
-    Friend WithEvents ContentPanel As Panel
-    Friend WithEvents DetailLabel2 As Label
-    Friend WithEvents AnimationTimer As Timer
-    Friend WithEvents PercentLabel As Label
-    Friend WithEvents CountLabel As Label
-    Friend WithEvents NameLabel As Label
-    Friend WithEvents PathLabel As Label
-    Friend WithEvents SizeLabel As Label
-    Friend WithEvents TimeLabel As Label
-    Friend WithEvents StateLabel As Label
-    Friend WithEvents SpeedLabel As Label
-    Friend WithEvents RateLabel As Label
-    Friend WithEvents TotalLabel As Label
-    Friend WithEvents RemainingLabel As Label
-    Friend WithEvents ElapsedLabel As Label
-    Friend WithEvents ErrorLabel As Label
-    Friend WithEvents WarningLabel As Label
-    Friend WithEvents InfoLabel2 As Label
-    Friend WithEvents DetailLabel As Label
-    Friend WithEvents OwnerLabel As Label
-    Friend WithEvents ModeLabel As Label
-    Friend WithEvents VersionLabel As Label
-    Friend WithEvents IdLabel As Label
-    Friend WithEvents HostLabel As Label
-    Friend WithEvents PortLabel As Label
-    Friend WithEvents UserLabel As Label
-    Friend WithEvents MessageLabel As Label
-    Friend WithEvents StatusMessageLabel As Label
-    Friend WithEvents TitleDetailLabel As Label
-    Friend WithEvents NoteLabel As Label
-    Friend WithEvents FooterLabel As Label
-    Friend WithEvents HintLabel As Label
-    Friend WithEvents BannerLabel As Label
-    Friend WithEvents CaptionLabel As Label
-    Friend WithEvents SourceLabel As Label
-    Friend WithEvents TargetLabel As Label
-    Friend WithEvents FileLabel As Label
-    Friend WithEvents FolderLabel As Label
-    Friend WithEvents ResultLabel As Label
-    Friend WithEvents SummaryLabel As Label
-    Friend WithEvents GroupLabel As Label
-    Friend WithEvents ItemLabel As Label
-    Friend WithEvents CodeLabel As Label
 
 #End Region ' Designer Variables 
 

@@ -23,16 +23,16 @@ Partial Public Class frmProcess
                 Dim obs = TagObservation.CreateTagObservation(DateTime.Now, serialNumber, [Shared].CurrentStation.StationNum, epc, TagObservation.Rules.Ignore, TagObservation.Tasks.Ignore, TagObservation.ObservationType.Process)
 				If mHostCtrl.PublishTagObservation(obs) Then
 
-                    HeaderLabel.ForeColor = SystemColors.ControlText
-                    HeaderLabel.Text = ""
+                    lblMsg.ForeColor = SystemColors.ControlText
+                    lblMsg.Text = ""
 
                     ' DoEvents lets the label repaint before returning to the caller.
                     Application.DoEvents()
 
 				Else
 
-					HeaderLabel.ForeColor = Color.Red
-					HeaderLabel.Text = String.Concat(LocalizedStrings.TXT_LatestEPC, mHostCtrl.RFIDCollectionSiteId)
+					lblMsg.ForeColor = Color.Red
+					lblMsg.Text = String.Concat(LocalizedStrings.TXT_LatestEPC, mHostCtrl.RFIDCollectionSiteId)
 
                     ' A validation failure is logged with the EPC and does not abort the failure
                     ' display.
@@ -46,7 +46,7 @@ Partial Public Class frmProcess
 					Application.DoEvents()
 
 					' Only the colour is reset; the failure text stays visible.
-					HeaderLabel.ForeColor = SystemColors.ControlText
+					lblMsg.ForeColor = SystemColors.ControlText
 
                 End If
 
@@ -102,15 +102,15 @@ Partial Public Class frmProcess
 	Private Sub ResetStatusDisplay(ByVal sender As Object, ByVal e As EventArgs)
 
         ' clear process control labels
-        HeaderLabel.ForeColor = SystemColors.ControlText
-        HeaderLabel.Text = String.Empty
+        lblMsg.ForeColor = SystemColors.ControlText
+        lblMsg.Text = String.Empty
 
-        ContentPanel.Visible = False
-        DetailLabel2.Text = String.Empty
+        pnlErrorMsg.Visible = False
+        lblError.Text = String.Empty
 
         ' The animation stops and tag polling resumes.
-        AnimationTimer.Enabled = False
-        PollTimer.Enabled = True
+        tmrErrorFlash.Enabled = False
+        tmrMsg.Enabled = True
 	End Sub
 
 #Region " M5e RFID Functions "

@@ -44,14 +44,14 @@ Partial Public Class frmProcess
                 Me.BeginInvoke(d, New Object() {connected})
                 Return
             ElseIf (connected) Then
-                StatusLabelSecondary.Text = "Connection Status: Connected"
-                StatusLabelSecondary.ForeColor = Color.Green
+                ssReaderStatus.Text = "Connection Status: Connected"
+                ssReaderStatus.ForeColor = Color.Green
                 _autoRestart = True
                 Call ApplyAntennaSetting()
             Else
                 _autoRestart = False
-                StatusLabelSecondary.Text = "Connection Status: Not Connected"
-                StatusLabelSecondary.ForeColor = Color.Red
+                ssReaderStatus.Text = "Connection Status: Not Connected"
+                ssReaderStatus.ForeColor = Color.Red
                 ' The device search runs only while no status text is held, so a value already
                 ' known is reused.
                 If _statusText Is Nothing OrElse String.IsNullOrEmpty(_statusText.Trim()) Then
@@ -81,11 +81,11 @@ Partial Public Class frmProcess
                 Select Case (oReaderStatus)
                     ' The Reader's transitioned to a new state.
                     Case (M5eControl.CtrlState.Idle)
-                        RefreshTimer.Enabled = True
+                        tmrFlash.Enabled = True
                         LogDebug(Me.ToString & ".Reader_StatusChangedHandler() - New ReaderStatus = IDLE")
                         ApplyAntennaSetting()
                     Case (M5eControl.CtrlState.Faulted)
-                        RefreshTimer.Enabled = True
+                        tmrFlash.Enabled = True
                         If _statusText Is Nothing OrElse String.IsNullOrEmpty(_statusText.Trim()) Then
                             FindDeviceSerialNumber()
                             ' A port that is already set is kept. The status text only fills in a
@@ -100,16 +100,16 @@ Partial Public Class frmProcess
                         System.Threading.Thread.Sleep(1000)
                         ConnectReader()
                     Case (M5eControl.CtrlState.Stopped)
-                        RefreshTimer.Enabled = True
+                        tmrFlash.Enabled = True
                         DisconnectReader()
                         System.Threading.Thread.Sleep(1000)
                         ConnectReader()
                     Case (M5eControl.CtrlState.ReadingTag)
                         ' The refresh timer stays off while a tag operation is in progress. Any
                         ' idle, faulted or stopped report turns it back on.
-                        RefreshTimer.Enabled = False
+                        tmrFlash.Enabled = False
                     Case (M5eControl.CtrlState.WritingTag)
-                        RefreshTimer.Enabled = False
+                        tmrFlash.Enabled = False
                 End Select
             End If
         Catch ex As Exception
@@ -132,9 +132,9 @@ Partial Public Class frmProcess
         Try
             _reader.StopReadTag()
             ' The timer stays off until the reader reports its first state.
-            RefreshTimer.Enabled = False
-            StatusLabelSecondary.ForeColor = SystemColors.ControlText
-            StatusLabelSecondary.BackColor = SystemColors.Control
+            tmrFlash.Enabled = False
+            ssReaderStatus.ForeColor = SystemColors.ControlText
+            ssReaderStatus.BackColor = SystemColors.Control
         Catch ex As Exception
             LogError("Failure in " & Me.ToString & ". " & ex.ToString)
         End Try

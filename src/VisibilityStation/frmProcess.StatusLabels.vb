@@ -23,9 +23,9 @@ Partial Public Class frmProcess
                 pcSettings = Replace(pcSettings, "", "")
                 .AutoSize = True
                 .Text = Trim(pcSettings) & ""
-                ' Rows stack below InfoLabel, and sort order 1 sits right at its bottom. For
+                ' Rows stack below lblStation, and sort order 1 sits right at its bottom. For
                 ' example, with a spacing of 25, order 3 sits 50 pixels lower.
-                .Top = (piSortOrder - 1) * _rowSpacing + InfoLabel.Bottom
+                .Top = (piSortOrder - 1) * _rowSpacing + lblStation.Bottom
             End With
         Catch ex As Exception
             gLog.Log(LogLevel.Error, "", Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name,
@@ -46,7 +46,7 @@ Partial Public Class frmProcess
                 .Left = piOffset + 5
                 ' This uses the same row formula as the caption, so a value label lines up with
                 ' the caption of the same sort order.
-                .Top = (piSortOrder - 1) * _rowSpacing + InfoLabel.Bottom
+                .Top = (piSortOrder - 1) * _rowSpacing + lblStation.Bottom
                 .Text = ""
                 ' AutoSize is off, so this width holds and fills to 20 pixels short of the form's
                 ' right edge. For example, a form 800 wide with offset 300 gives Left 305 and
@@ -71,10 +71,10 @@ Partial Public Class frmProcess
 
             Dim lcMSG As String = If(isOnline, "ONLINE", "OFFLINE")
 
-            HostStatusLabel.Text = "Vibration" & " - " & lcMSG
+            ssHostStatus.Text = "Vibration" & " - " & lcMSG
 
-            HostStatusLabel.ForeColor = If(isOnline, Color.Green, Color.Red)
-            HostStatusLabel.BackColor = If(isOnline, SystemColors.Control, Color.Yellow)
+            ssHostStatus.ForeColor = If(isOnline, Color.Green, Color.Red)
+            ssHostStatus.BackColor = If(isOnline, SystemColors.Control, Color.Yellow)
 
             ' enable if Mhostctrl is connected
 
@@ -97,12 +97,12 @@ Partial Public Class frmProcess
         Try
             ' Any back colour other than Control counts as highlighted, so a click returns the
             ' label to normal.
-            If StatusLabelSecondary.BackColor = SystemColors.Control Then
-                StatusLabelSecondary.BackColor = Color.LightGray
-                StatusLabelSecondary.ForeColor = Color.Red
+            If ssReaderStatus.BackColor = SystemColors.Control Then
+                ssReaderStatus.BackColor = Color.LightGray
+                ssReaderStatus.ForeColor = Color.Red
             Else
-                StatusLabelSecondary.BackColor = SystemColors.Control
-                StatusLabelSecondary.ForeColor = Color.Green
+                ssReaderStatus.BackColor = SystemColors.Control
+                ssReaderStatus.ForeColor = Color.Green
             End If
         Catch ex As Exception
             gLog.Log(LogLevel.Error, "", Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message)
@@ -120,8 +120,8 @@ Partial Public Class frmProcess
             ' Value labels are blanked before polling starts and the panel is shown.
             ClearMatchingControlTexts()
 
-            PollTimer.Enabled = True
-            ContentPanel.Visible = True
+            tmrMsg.Enabled = True
+            pnlErrorMsg.Visible = True
 
             [Shared].CurrentAction = [Shared].ScanAction.None
         Catch ex As Exception
@@ -137,7 +137,7 @@ Partial Public Class frmProcess
                 ' remaining item.
                 Dim lcName As String = CStr(item)
                 ' Only the form's top-level controls are searched, so labels placed inside
-                ' ContentPanel or another container are not blanked.
+                ' pnlErrorMsg or another container are not blanked.
                 For Each ctl As Control In Me.Controls
                     ' Option Compare Text makes this name match case-insensitive.
                     If ctl.Name = "" & lcName Then

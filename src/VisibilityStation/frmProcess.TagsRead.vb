@@ -47,8 +47,8 @@ Partial Public Class frmProcess
                     ' treats Nothing and "" as equal here, so a blank tag_id is skipped while
                     ' _lastTagId is unset.
                     If (_lastTagId <> sTagId) Then
-                        HeaderLabel.BackColor = SystemColors.Control
-                        HeaderLabel.Text = "Reading tag..."
+                        lblMsg.BackColor = SystemColors.Control
+                        lblMsg.Text = "Reading tag..."
                         InitializeForm()
                         _lastTagId = sTagId
 
@@ -75,33 +75,33 @@ Partial Public Class frmProcess
                                 ' tag's read count is below 2.
                                 If (App2.[Shared].CurrentStation.StationNum = 1) And _readCount < 2 Then
                                     If String.IsNullOrWhiteSpace(Trim(_dailyRecord.tag_id)) Then
-                                        DetailLabel2.Text = "No project assigned for tag " & RFIDTagHelper.GetOmega128_tag_id(_currentTag)
+                                        lblError.Text = "No project assigned for tag " & RFIDTagHelper.GetOmega128_tag_id(_currentTag)
                                         ' Every alert path shows the panel and starts both timers.
-                                        ' AnimationTimer makes it flash.
-                                        ContentPanel.Visible = True
-                                        AnimationTimer.Enabled = True
-                                        PollTimer.Enabled = True
+                                        ' tmrErrorFlash makes it flash.
+                                        pnlErrorMsg.Visible = True
+                                        tmrErrorFlash.Enabled = True
+                                        tmrMsg.Enabled = True
                                     ElseIf (_dailyRecord.tag_id <> sTagId) Then
-                                        DetailLabel2.Text = "Tag belongs to another project: " & RFIDTagHelper.GetOmega128_tag_id(_currentTag)
-                                        ContentPanel.Visible = True
-                                        AnimationTimer.Enabled = True
-                                        PollTimer.Enabled = True
+                                        lblError.Text = "Tag belongs to another project: " & RFIDTagHelper.GetOmega128_tag_id(_currentTag)
+                                        pnlErrorMsg.Visible = True
+                                        tmrErrorFlash.Enabled = True
+                                        tmrMsg.Enabled = True
                                     Else
                                         LogEntry(LogLevel.Information, "Recording an observation for the current tag.", LogToArgument(Me), "HandleTagsRead")
                                         RecordObservation(_currentTag, sTagId)
                                     End If
                                 End If
                             Else
-                                DetailLabel2.Text = "Unable to save cargo for tag " & RFIDTagHelper.GetOmega128_tag_id(_currentTag)
-                                ContentPanel.Visible = True
-                                AnimationTimer.Enabled = True
-                                PollTimer.Enabled = True
+                                lblError.Text = "Unable to save cargo for tag " & RFIDTagHelper.GetOmega128_tag_id(_currentTag)
+                                pnlErrorMsg.Visible = True
+                                tmrErrorFlash.Enabled = True
+                                tmrMsg.Enabled = True
                             End If
                         Else
-                            DetailLabel2.Text = "No tag data"
-                            ContentPanel.Visible = True
-                            AnimationTimer.Enabled = True
-                            PollTimer.Enabled = True
+                            lblError.Text = "No tag data"
+                            pnlErrorMsg.Visible = True
+                            tmrErrorFlash.Enabled = True
+                            tmrMsg.Enabled = True
                         End If
                     End If
                 Next
@@ -155,11 +155,11 @@ Partial Public Class frmProcess
     ''' <summary>
     ''' Flashes the reader status while the reader is faulted, stopped or idle.
     ''' </summary>
-    Private Sub HandleRefreshTick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If StatusLabelSecondary.ForeColor = Color.Maroon Then
-            StatusLabelSecondary.ForeColor = Color.Red
+    Private Sub HandleFlashTick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If ssReaderStatus.ForeColor = Color.Maroon Then
+            ssReaderStatus.ForeColor = Color.Red
         Else
-            StatusLabelSecondary.ForeColor = Color.Maroon
+            ssReaderStatus.ForeColor = Color.Maroon
         End If
     End Sub
 
@@ -180,10 +180,10 @@ Partial Public Class frmProcess
         Try
             ' Each tick alternates between red and yellow. Any other starting color turns red
             ' first.
-            If (ContentPanel.BackColor = Color.Red) Then
-                ContentPanel.BackColor = Color.Yellow
+            If (pnlErrorMsg.BackColor = Color.Red) Then
+                pnlErrorMsg.BackColor = Color.Yellow
             Else
-                ContentPanel.BackColor = Color.Red
+                pnlErrorMsg.BackColor = Color.Red
             End If
         Catch ex As Exception
             ' just swallow the exception and continue, assuming it's a fluke; even if it's not, we should refrain from exposing odd UI explanations

@@ -40,36 +40,36 @@ Partial Public Class frmProcess_AsRe
             If [Shared].CurrentStation IsNot Nothing Then
                 ' Base visibility is set first so that the remake, rework and reject blocks below
                 ' can override it. Reordering would undo those overrides.
-                RejectButton.Visible = EmbeddedResourceReader.ReadInt32(8432) <> 0
-                PauseButton.Visible = EmbeddedResourceReader.ReadInt32(8436) <> 0
-                StopButton.Visible = EmbeddedResourceReader.ReadInt32(8440) <> 0
+                btnReject.Visible = EmbeddedResourceReader.ReadInt32(8432) <> 0
+                btnRemake.Visible = EmbeddedResourceReader.ReadInt32(8436) <> 0
+                btnRework.Visible = EmbeddedResourceReader.ReadInt32(8440) <> 0
                 ' The flags are independent, so more than one button can be moved in the same
                 ' call.
                 With [Shared].CurrentStation
                     If .remake Then
-                        PauseButton.Left = EmbeddedResourceReader.ReadInt32(8444)
-                        PauseButton.Width = EmbeddedResourceReader.ReadInt32(8448)
-                        PauseButton.Top = EmbeddedResourceReader.ReadInt32(8452)
-                        PauseButton.Height = EmbeddedResourceReader.ReadInt32(8456)
-                        PauseButton.Visible = EmbeddedResourceReader.ReadInt32(8460) <> 0
+                        btnRemake.Left = EmbeddedResourceReader.ReadInt32(8444)
+                        btnRemake.Width = EmbeddedResourceReader.ReadInt32(8448)
+                        btnRemake.Top = EmbeddedResourceReader.ReadInt32(8452)
+                        btnRemake.Height = EmbeddedResourceReader.ReadInt32(8456)
+                        btnRemake.Visible = EmbeddedResourceReader.ReadInt32(8460) <> 0
                         ' Brings the moved button above any controls it now overlaps.
-                        PauseButton.BringToFront()
+                        btnRemake.BringToFront()
                     End If
                     If .rework Then
-                        StopButton.Left = EmbeddedResourceReader.ReadInt32(8464)
-                        StopButton.Width = EmbeddedResourceReader.ReadInt32(8468)
-                        StopButton.Top = EmbeddedResourceReader.ReadInt32(8472)
-                        StopButton.Height = EmbeddedResourceReader.ReadInt32(8476)
-                        StopButton.Visible = EmbeddedResourceReader.ReadInt32(8480) <> 0
-                        StopButton.BringToFront()
+                        btnRework.Left = EmbeddedResourceReader.ReadInt32(8464)
+                        btnRework.Width = EmbeddedResourceReader.ReadInt32(8468)
+                        btnRework.Top = EmbeddedResourceReader.ReadInt32(8472)
+                        btnRework.Height = EmbeddedResourceReader.ReadInt32(8476)
+                        btnRework.Visible = EmbeddedResourceReader.ReadInt32(8480) <> 0
+                        btnRework.BringToFront()
                     End If
                     If .reject Then
-                        RejectButton.Left = EmbeddedResourceReader.ReadInt32(8484)
-                        RejectButton.Width = EmbeddedResourceReader.ReadInt32(8488)
-                        RejectButton.Top = EmbeddedResourceReader.ReadInt32(8492)
-                        RejectButton.Height = EmbeddedResourceReader.ReadInt32(8496)
-                        RejectButton.Visible = EmbeddedResourceReader.ReadInt32(8500) <> 0
-                        RejectButton.BringToFront()
+                        btnReject.Left = EmbeddedResourceReader.ReadInt32(8484)
+                        btnReject.Width = EmbeddedResourceReader.ReadInt32(8488)
+                        btnReject.Top = EmbeddedResourceReader.ReadInt32(8492)
+                        btnReject.Height = EmbeddedResourceReader.ReadInt32(8496)
+                        btnReject.Visible = EmbeddedResourceReader.ReadInt32(8500) <> 0
+                        btnReject.BringToFront()
                     End If
                 End With
             End If
@@ -83,9 +83,9 @@ Partial Public Class frmProcess_AsRe
     ''' </summary>
     Private Sub DisableActionButtons()
         Try
-            PauseButton.Visible = EmbeddedResourceReader.ReadInt32(8524) <> 0
-            StopButton.Visible = EmbeddedResourceReader.ReadInt32(8528) <> 0
-            RejectButton.Visible = EmbeddedResourceReader.ReadInt32(8532) <> 0
+            btnRemake.Visible = EmbeddedResourceReader.ReadInt32(8524) <> 0
+            btnRework.Visible = EmbeddedResourceReader.ReadInt32(8528) <> 0
+            btnReject.Visible = EmbeddedResourceReader.ReadInt32(8532) <> 0
         Catch ex As Exception
             log(LogLevel.ERR, ResourceStrings.GetString(4069), Me.Name, ResourceStrings.GetString(10963), ex.Message)
         End Try
@@ -95,7 +95,7 @@ Partial Public Class frmProcess_AsRe
         Try
             ' An exception in the first block skips the second one. Both are covered by one log
             ' entry.
-            With CancelButton
+            With btnNext
                 .Left = EmbeddedResourceReader.ReadInt32(8556)
                 .Width = EmbeddedResourceReader.ReadInt32(8560)
                 .Top = EmbeddedResourceReader.ReadInt32(8564)
@@ -103,7 +103,7 @@ Partial Public Class frmProcess_AsRe
                 .Visible = EmbeddedResourceReader.ReadInt32(8572) <> 0
                 .BringToFront()
             End With
-            With CancelButton2
+            With btnCancel
                 .Left = EmbeddedResourceReader.ReadInt32(8576)
                 .Width = EmbeddedResourceReader.ReadInt32(8580)
                 .Top = EmbeddedResourceReader.ReadInt32(8584)
@@ -122,10 +122,10 @@ Partial Public Class frmProcess_AsRe
     ''' </summary>
     Private Sub ShowConfirmAndCancel()
         Try
-            CancelButton.Visible = EmbeddedResourceReader.ReadInt32(8616) <> 0
-            CancelButton.BringToFront()
-            CancelButton2.Visible = EmbeddedResourceReader.ReadInt32(8620) <> 0
-            CancelButton2.BringToFront()
+            btnNext.Visible = EmbeddedResourceReader.ReadInt32(8616) <> 0
+            btnNext.BringToFront()
+            btnCancel.Visible = EmbeddedResourceReader.ReadInt32(8620) <> 0
+            btnCancel.BringToFront()
         Catch ex As Exception
             log(LogLevel.ERR, ResourceStrings.GetString(4069), Me.Name, ResourceStrings.GetString(11009), ex.Message)
         End Try
@@ -133,7 +133,7 @@ Partial Public Class frmProcess_AsRe
 
     Private Sub ConfigureSkipAndCancel()
         Try
-            With ClearButton
+            With btnUpdate
                 .Left = EmbeddedResourceReader.ReadInt32(8644)
                 .Width = EmbeddedResourceReader.ReadInt32(8648)
                 .Top = EmbeddedResourceReader.ReadInt32(8652)
@@ -141,9 +141,9 @@ Partial Public Class frmProcess_AsRe
                 .Visible = EmbeddedResourceReader.ReadInt32(8660) <> 0
                 .BringToFront()
             End With
-            ' CancelButton2 gets different bounds here than in ConfigureConfirmAndCancel, and the
+            ' btnCancel gets different bounds here than in ConfigureConfirmAndCancel, and the
             ' later call wins.
-            With CancelButton2
+            With btnCancel
                 .Left = EmbeddedResourceReader.ReadInt32(8664)
                 .Width = EmbeddedResourceReader.ReadInt32(8668)
                 .Top = EmbeddedResourceReader.ReadInt32(8672)

@@ -24,9 +24,9 @@ Partial Public Class frmProcess_AsRe
                 key = Replace(key, "-", " ")
                 .AutoSize = False
                 .Text = Trim(key) & ":"
-                ' Rows are 1-based and stack below the D18 label and pause button with a 5px gap.
+                ' Rows are 1-based and stack below the station label and the remake button with a 5px gap.
                 ' With spacing 25 and heights 20 and 30, row 3 gives 50+20+30+5=105.
-                .Top = ((row - 1) * _rowSpacing) + D18LabelControl.Height + PauseButton.Height + 5
+                .Top = ((row - 1) * _rowSpacing) + lblStation.Height + btnRemake.Height + 5
             End With
         Catch ex1 As Exception
             ex = ex1
@@ -43,7 +43,7 @@ Partial Public Class frmProcess_AsRe
                 .Font = New Font("Microsoft Sans Serif", 9.75F, FontStyle.Regular)
                 .AutoSize = False
                 .Width = width + 5
-                .Top = ((row - 1) * _rowSpacing) + D18LabelControl.Height + PauseButton.Height + 5
+                .Top = ((row - 1) * _rowSpacing) + lblStation.Height + btnRemake.Height + 5
                 .Text = " "
                 ' Width must be set first, because Left is derived from it. With width 100 and a
                 ' form 600 wide, the label is 105 wide and Left is 475, which keeps it 20px from
@@ -63,9 +63,9 @@ Partial Public Class frmProcess_AsRe
                 isConnected = mHostCtrl.IsConnected
             End If
             Dim statusText As String = String.Format("SQL: {0}", If(isConnected, "Connected", "Disconnected"))
-            StatusLabel2.Text = statusText
-            StatusLabel2.BackColor = If(isConnected, Color.Green, Color.Red)
-            StatusLabel2.ForeColor = If(isConnected, Color.Black, Color.White)
+            ssHostStatus.Text = statusText
+            ssHostStatus.BackColor = If(isConnected, Color.Green, Color.Red)
+            ssHostStatus.ForeColor = If(isConnected, Color.Black, Color.White)
             If Not mHostCtrl Is Nothing Then
                 ' The host counts as active only when both this form's flag and the host's own
                 ' connection are true.
@@ -85,13 +85,13 @@ Partial Public Class frmProcess_AsRe
         Try
             ' A black foreground switches to yellow on red. Any other colour switches to black on
             ' green.
-            If StatusLabel.ForeColor = Color.Black Then
-                StatusLabel.ForeColor = Color.Yellow
-                StatusLabel.BackColor = Color.Red
+            If ssReaderStatus.ForeColor = Color.Black Then
+                ssReaderStatus.ForeColor = Color.Yellow
+                ssReaderStatus.BackColor = Color.Red
                 Return
             End If
-            StatusLabel.ForeColor = Color.Black
-            StatusLabel.BackColor = Color.Green
+            ssReaderStatus.ForeColor = Color.Black
+            ssReaderStatus.BackColor = Color.Green
         Catch ex As Exception
             log.Write(LogLevel.Error, "Error encountered in {0}.{1}: {2}", Me.Name, "OnToolStatusClick", ex.Message)
         End Try
@@ -100,19 +100,19 @@ Partial Public Class frmProcess_AsRe
     Private Sub LoadFormState()
         ' A failure at any step skips all later steps, including ApplySettings.
         Try
-            BusyPanel.Visible = False
+            pnlErrorMsg.Visible = False
             Me.Text = String.Format(CStr(Me.Tag), [Shared].LastScan)
             ' This also calls ShowConfirmAndCancel, UpdateButtons and ApplyStationState, so on
             ' load these run again below.
             Call ClearControlTexts()
-            RefreshTimer.Enabled = True
-            ConnectionLabel.Text = "Connecting..."
+            tmrMsg.Enabled = True
+            lblMsg.Text = "Connecting..."
             [Shared].CurrentAction = [Shared].ScanAction.None
             ' Station 1 hides the action buttons instead of applying station state.
             If [Shared].CurrentStation.StationNum = 1 Then
-                RejectButton.Visible = False
-                PauseButton.Visible = False
-                StopButton.Visible = False
+                btnReject.Visible = False
+                btnRemake.Visible = False
+                btnRework.Visible = False
                 Call DisableActionButtons()
                 Call ShowConfirmAndCancel()
                 Call UpdateButtons()
@@ -144,7 +144,7 @@ Partial Public Class frmProcess_AsRe
             [Shared].CurrentAction = [Shared].ScanAction.None
             Return
         End If
-        ConnectionLabel.Text = action.ToString() & ": " & _reworkRecord.Description
+        lblMsg.Text = action.ToString() & ": " & _reworkRecord.Description
         If action = [Shared].ScanAction.Reject Then
             ConfigureSkipAndCancel()
         Else
@@ -178,7 +178,7 @@ Partial Public Class frmProcess_AsRe
 
     Private Sub ClearScreenClick(ByVal sender As Object, ByVal e As EventArgs)
         ClearControlTexts()
-        ConnectionLabel.Text = String.Empty
+        lblMsg.Text = String.Empty
     End Sub
 
     Private Sub ExitClick(ByVal sender As Object, ByVal e As EventArgs)

@@ -14,15 +14,6 @@ Namespace VisibilityStation
 Partial Public Class frmProcess_AsRe
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents D17Label As System.Windows.Forms.Label
-    Friend WithEvents ValueD17Label As System.Windows.Forms.Label
-    Friend WithEvents D18Label As System.Windows.Forms.Label
-    Friend WithEvents ValueD18Label As System.Windows.Forms.Label
-    Friend WithEvents D19Label As System.Windows.Forms.Label
-    Friend WithEvents ValueD19Label As System.Windows.Forms.Label
-    Friend WithEvents D20Label As System.Windows.Forms.Label
-    Friend WithEvents ValueD20Label As System.Windows.Forms.Label
-
     Public Property HostControl() As RenleTro.CabineTRACK.Omega.HostControl
         Get
             Return mHostCtrl
@@ -55,7 +46,7 @@ Partial Public Class frmProcess_AsRe
         End Get
     End Property
 
-    Private Sub OnFormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub HandleFormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
         Try
             Dim sw As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
             DisconnectReader()
@@ -76,8 +67,8 @@ Partial Public Class frmProcess_AsRe
 
     Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            D18LabelControl.Text = App2.Shared.LastScan & "" & App2.Shared.LastRecord
-            D17LabelControl.Text = "" & My.Application.Info.Version.ToString()
+            lblStation.Text = App2.Shared.LastScan & "" & App2.Shared.LastRecord
+            lblVersion.Text = "" & My.Application.Info.Version.ToString()
 
             Initializer.StartupRFIDSystem()
 
@@ -91,13 +82,13 @@ Partial Public Class frmProcess_AsRe
                 ' and opening the connection.
                 Thread.Sleep(1000)
                 InitializeConnection()
-                StatusLabelLeft.Visible = True
-                ItemStatusLabel.Visible = True
-                ActionButton.Visible = True
+                sslblPrinter.Visible = True
+                sslblPrinterStatus.Visible = True
+                btnCalibratePrinter.Visible = True
             Else
-                StatusLabelLeft.Visible = False
-                ItemStatusLabel.Visible = False
-                ActionButton.Visible = False
+                sslblPrinter.Visible = False
+                sslblPrinterStatus.Visible = False
+                btnCalibratePrinter.Visible = False
             End If
 
             LoadSerialNumber()
@@ -119,7 +110,7 @@ Partial Public Class frmProcess_AsRe
                 End If
             End If
 
-            BusyPanel.Visible = True
+            pnlErrorMsg.Visible = True
 
             'Start Sound Player
             _beepSound = New SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetLogRoot(), My.Resources.CmdSound))

@@ -69,8 +69,8 @@ Partial Public Class frmProcess_AsRe
                 IsReady = App2.[Shared].Printer.IsConnected
             End If
 
-            ItemStatusLabel.Text = If(IsReady, ControlResources.Printer_ReadyText, ControlResources.Printer_NotReadyText)
-            ItemStatusLabel.Image = If(IsReady, My.Resources.Resources.PrinterReady, My.Resources.Resources.PrinterNotReady)
+            sslblPrinterStatus.Text = If(IsReady, ControlResources.Printer_ReadyText, ControlResources.Printer_NotReadyText)
+            sslblPrinterStatus.Image = If(IsReady, My.Resources.Resources.PrinterReady, My.Resources.Resources.PrinterNotReady)
 
         Catch err As Exception
             Logger.LogMessage(Logger.LogLevel.Error, "Failed to select printer {0} in module {1}: {2}", Me.Name, "UpdateStatusDisplay", err.Message)

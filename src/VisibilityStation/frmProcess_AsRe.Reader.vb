@@ -13,7 +13,7 @@ Partial Public Class frmProcess_AsRe
 #Region "Form Handlers"
     Private Sub UpdateStartButton()
         Try
-            CancelButton2.Visible = False
+            btnCancel.Visible = False
         Catch ex As Exception
             CabineTRACK.Omega.BusinessLogic.Logger.Write(LogLevel.Error, My.Resources.AppCatCriticalFormErrors, Me.Name, "failed to update the start button", ex.Message)
         End Try
@@ -21,22 +21,22 @@ Partial Public Class frmProcess_AsRe
 
     Private Sub UpdateButtons()
         Try
-            ClearButton.Visible = False
-            CancelButton2.Visible = False
+            btnUpdate.Visible = False
+            btnCancel.Visible = False
         Catch ex As Exception
             CabineTRACK.Omega.BusinessLogic.Logger.Write(LogLevel.Error, My.Resources.AppCatCriticalFormErrors, Me.Name, "failed to update the buttons", ex.Message)
         End Try
     End Sub
 
     Private Sub HandleFormLoad(sender As Object, e As System.EventArgs)
-        ConnectionLabel.Text = String.Empty 'allows screen to display properly
-        BusyPanel.Visible = False
-        BusyPanel.BackColor = System.Drawing.Color.Red
-        ConnectionLabel.BackColor = System.Drawing.Color.Transparent
-        Me.DetailLabel.Text = String.Empty
-        Me.DetailLabel.ForeColor = System.Drawing.Color.Black
+        lblMsg.Text = String.Empty 'allows screen to display properly
+        pnlErrorMsg.Visible = False
+        pnlErrorMsg.BackColor = System.Drawing.Color.Red
+        lblMsg.BackColor = System.Drawing.Color.Transparent
+        Me.lblError.Text = String.Empty
+        Me.lblError.ForeColor = System.Drawing.Color.Black
         'Turn on the timer to listen for events
-        Me.RefreshTimer.Enabled = True
+        Me.tmrMsg.Enabled = True
         LoadFormState()
     End Sub
 
@@ -44,23 +44,23 @@ Partial Public Class frmProcess_AsRe
 
 #Region "Base Form Routines"
     ''' <summary>
-    ''' PollTimer flashes the reader status; ElapsedTimer flashes the error panel.
+    ''' tmrFlash flashes the reader status; tmrErrorFlash flashes the error panel.
     ''' </summary>
     Private Sub FlashReaderStatus(ByVal sender As Object, ByVal e As EventArgs)
-        StatusLabel.ForeColor = If(StatusLabel.ForeColor = Color.Maroon, Color.Red, Color.Maroon)
+        ssReaderStatus.ForeColor = If(ssReaderStatus.ForeColor = Color.Maroon, Color.Red, Color.Maroon)
     End Sub
 
     Private Sub FlashErrorPanel(ByVal sender As Object, ByVal e As EventArgs)
-        BusyPanel.BackColor = If(BusyPanel.BackColor = Color.Red, Color.Yellow, Color.Red)
+        pnlErrorMsg.BackColor = If(pnlErrorMsg.BackColor = Color.Red, Color.Yellow, Color.Red)
     End Sub
 
     ''' <summary>
-    ''' RefreshTimer clears the message and the error panel shown after a scan.
+    ''' tmrMsg clears the message and the error panel shown after a scan.
     ''' </summary>
     Private Sub ClearMessage(ByVal sender As Object, ByVal e As EventArgs)
-        RefreshTimer.Enabled = False
-        ElapsedTimer.Enabled = False
-        BusyPanel.Visible = False
+        tmrMsg.Enabled = False
+        tmrErrorFlash.Enabled = False
+        pnlErrorMsg.Visible = False
     End Sub
 
     ''' <summary>
@@ -214,15 +214,15 @@ Partial Public Class frmProcess_AsRe
                 Me.BeginInvoke(New M5eControl.ConnectionStatusChangedDelegate(AddressOf OnConnectionStatusChanged), New Object() {connected})
                 Return
             ElseIf connected Then
-                Me.StatusLabel.Text = CabineTRACK.Omega.BusinessLogic.Culture.GetFeedbackText("readerc")
-                Me.StatusLabel.ForeColor = System.Drawing.Color.Lime
+                Me.ssReaderStatus.Text = CabineTRACK.Omega.BusinessLogic.Culture.GetFeedbackText("readerc")
+                Me.ssReaderStatus.ForeColor = System.Drawing.Color.Lime
                 _isConnected = True
                 ' Settings are applied on connect only while _isInitialized is False.
                 If Not _isInitialized Then ApplySettings()
             Else
                 _isConnected = False
-                Me.StatusLabel.Text = CabineTRACK.Omega.BusinessLogic.Culture.GetFeedbackText("readerd")
-                Me.StatusLabel.ForeColor = System.Drawing.Color.Red
+                Me.ssReaderStatus.Text = CabineTRACK.Omega.BusinessLogic.Culture.GetFeedbackText("readerd")
+                Me.ssReaderStatus.ForeColor = System.Drawing.Color.Red
                 ' The serial is only looked up again after a disconnect and only when none is
                 ' cached, so a later connect can target the device by serial.
                 If _deviceSerial Is Nothing OrElse String.IsNullOrEmpty(_deviceSerial.Trim()) Then

@@ -39,7 +39,7 @@ Partial Public Class frmProcess_AsRe
 
             Select Case state
                 Case M5eControl.CtrlState.Idle
-                    InstanceHolder0253.Invoke(PollTimer, EmbeddedResourceReader.ReadInt32(8980) <> 0)
+                    InstanceHolder0253.Invoke(tmrFlash, EmbeddedResourceReader.ReadInt32(8980) <> 0)
                     Dim idleLevel As Integer = EmbeddedResourceReader.ReadInt32(8984)
                     Dim idleMessage As String = ResourceStrings.GetString(9164)
                     Dim idleArgs As Object() = New Object(EmbeddedResourceReader.ReadInt32(8988) - 1) {}
@@ -53,7 +53,7 @@ Partial Public Class frmProcess_AsRe
                     End If
 
                 Case M5eControl.CtrlState.Faulted
-                    InstanceHolder0253.Invoke(PollTimer, EmbeddedResourceReader.ReadInt32(9000) <> 0)
+                    InstanceHolder0253.Invoke(tmrFlash, EmbeddedResourceReader.ReadInt32(9000) <> 0)
                     ' The serial is reloaded only when it is Nothing or fails the
                     ' InstanceHolder1055 check. The reader's value is replaced only when it is
                     ' also Nothing or fails that check.
@@ -70,16 +70,16 @@ Partial Public Class frmProcess_AsRe
                     ConnectReader2()
 
                 Case M5eControl.CtrlState.Stopped
-                    InstanceHolder0253.Invoke(PollTimer, EmbeddedResourceReader.ReadInt32(9008) <> 0)
+                    InstanceHolder0253.Invoke(tmrFlash, EmbeddedResourceReader.ReadInt32(9008) <> 0)
                     DisconnectReader()
                     InstanceHolder0243.Execute(EmbeddedResourceReader.ReadInt32(9012))
                     ConnectReader2()
 
                 Case M5eControl.CtrlState.ReadingTag
-                    InstanceHolder0253.Invoke(PollTimer, EmbeddedResourceReader.ReadInt32(9016) <> 0)
+                    InstanceHolder0253.Invoke(tmrFlash, EmbeddedResourceReader.ReadInt32(9016) <> 0)
 
                 Case M5eControl.CtrlState.WritingTag
-                    InstanceHolder0253.Invoke(PollTimer, EmbeddedResourceReader.ReadInt32(9020) <> 0)
+                    InstanceHolder0253.Invoke(tmrFlash, EmbeddedResourceReader.ReadInt32(9020) <> 0)
             End Select
         Catch ex As Exception
             Dim errorLevel As Integer = EmbeddedResourceReader.ReadInt32(9024)
@@ -115,9 +115,9 @@ Partial Public Class frmProcess_AsRe
             ' If this first reader call throws, the timer and status label keep their previous
             ' values.
             Holder057.Invoke(_m5eReader)
-            InstanceHolder0253.Invoke(PollTimer, EmbeddedResourceReader.ReadInt32(9076) <> 0)
-            InstanceHolder1282.Invoke(StatusLabel, Holder109.Execute())
-            InstanceHolder1262.Invoke(StatusLabel, InstanceHolder0033.Execute())
+            InstanceHolder0253.Invoke(tmrFlash, EmbeddedResourceReader.ReadInt32(9076) <> 0)
+            InstanceHolder1282.Invoke(ssReaderStatus, Holder109.Execute())
+            InstanceHolder1262.Invoke(ssReaderStatus, InstanceHolder0033.Execute())
         Catch ex As Exception
             Dim errorLevel As Integer = EmbeddedResourceReader.ReadInt32(9080)
             Dim errorMessage As String = ResourceStrings.GetString(4069)

@@ -24,7 +24,7 @@ Partial Public Class frmProcess_AsRe
     ''' <summary>
     ''' Handles each batch of tags from the reader on the UI thread. A new Omega128 tag is reported
     ''' to the host, its daily record is shown and the visibility check records it. The same tag is
-    ''' handled again only after RefreshTimer2 has cleared the last tag.
+    ''' handled again only after tmrClearLastTag has cleared the last tag.
     ''' </summary>
     Private Sub OnTagsRead(ByVal sender As M5eControl, ByVal tags As List(Of RFID.ThingMagic.C1G2.RFIDTag))
         Try
@@ -36,12 +36,12 @@ Partial Public Class frmProcess_AsRe
                 Dim omega As OMEGA128 = OMEGA128.Parse(tag.EPC)
                 If omega Is Nothing OrElse String.Compare(tag.EPCString, _lastTagEpc, True) = 0 Then Continue For
                 _lastTagEpc = tag.EPCString
-                RefreshTimer2.Enabled = True
+                tmrClearLastTag.Enabled = True
                 _dailyRecord = Nothing
                 If Not mHostCtrl.ReportTag(omega.Id, tag.EPCString, _dailyRecord) OrElse _dailyRecord Is Nothing Then
-                    DetailLabel.Text = "No daily record for tag " & omega.Id
-                    BusyPanel.Visible = True
-                    ElapsedTimer.Enabled = True
+                    lblError.Text = "No daily record for tag " & omega.Id
+                    pnlErrorMsg.Visible = True
+                    tmrErrorFlash.Enabled = True
                     Continue For
                 End If
                 ApplyDailyRecord()
@@ -73,7 +73,7 @@ Partial Public Class frmProcess_AsRe
 
     Private Sub ClearLastTag(ByVal sender As Object, ByVal e As EventArgs)
         _lastTagEpc = String.Empty
-        RefreshTimer2.Enabled = False
+        tmrClearLastTag.Enabled = False
     End Sub
 
 
@@ -224,7 +224,7 @@ Partial Public Class frmProcess_AsRe
 
             If mHostCtrl.AddEpcTagObservation(eventData) Then
 
-                ConnectionLabel.Text = "Scan a Tag"
+                lblMsg.Text = "Scan a Tag"
 
                 ' A sound failure is ignored so it cannot stop the print and the screen reset.
                 Try
@@ -250,14 +250,14 @@ Partial Public Class frmProcess_AsRe
                     PrintHelper.Record = _dailyRecord
                     If Not PrintHelper.TryPrintList(errMessage) Then    'Failure
 
-                        DetailLabel.Text = "" & errMessage & _currentStation.ToString()
-                        BusyPanel.Visible = True
-                        RefreshTimer.Enabled = True
-                        ConnectionLabel.Text = ""
+                        lblError.Text = "" & errMessage & _currentStation.ToString()
+                        pnlErrorMsg.Visible = True
+                        tmrMsg.Enabled = True
+                        lblMsg.Text = ""
 
                     Else
 
-                        ConnectionLabel.Text = ""
+                        lblMsg.Text = ""
 
                     End If
 
