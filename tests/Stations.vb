@@ -32,7 +32,7 @@ Public Class Stations
         App.Configuration.UserName = "station"
         App.Configuration.PrinterIPAddress = "127.0.0.1"
         ' The process screens play their sounds from the program's sound folder.
-        Dim sounds = App2.[Shared].GetLogRoot()
+        Dim sounds = App2.[Shared].GetNoteLogFile()
         Directory.CreateDirectory(sounds)
         For Each wav In Directory.GetFiles(Path.Combine(RepoRoot(), "src", "Resources"), "*.wav")
             IO.File.Copy(wav, Path.Combine(sounds, Path.GetFileName(wav)), True)

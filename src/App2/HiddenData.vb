@@ -21,10 +21,6 @@ Friend Class ResourceStrings
     Public Shared Function GetString(index As Integer) As String
         Return Nothing
     End Function
-
-    Public Shared Function c8e8958d8f37c1e0f364a598b6bb741f7(index As Integer) As String
-        Return Nothing
-    End Function
 End Class
 
 End Namespace

@@ -443,7 +443,7 @@ Friend Class InstanceHolder0614
 End Class
 
 Friend Class InstanceHolder0644
-    Public Shared Function c4414d23b4668cc3a7c622799364ab14d(a As Object) As Object
+    Public Shared Function Invoke(a As Object) As Object
         Return Regex.Escape(a)
     End Function
 End Class
@@ -459,9 +459,6 @@ Friend Class InstanceHolder068
         Return Encoding.ASCII
     End Function
     Public Shared Function InvokeStatic() As Object
-        Return Encoding.ASCII
-    End Function
-    Public Shared Function c4414d23b4668cc3a7c622799364ab14d() As Object
         Return Encoding.ASCII
     End Function
 End Class
@@ -546,9 +543,6 @@ Friend Class InstanceHolder0802
         Return Encoding.UTF8
     End Function
     Public Shared Function InvokeStatic() As Object
-        Return Encoding.UTF8
-    End Function
-    Public Shared Function c4414d23b4668cc3a7c622799364ab14d() As Object
         Return Encoding.UTF8
     End Function
 End Class
@@ -857,9 +851,6 @@ Friend Class InstanceHolder1305
     Public Shared Sub Invoke(a As Object)
         Array.Reverse(a)
     End Sub
-    Public Shared Sub c4414d23b4668cc3a7c622799364ab14d(a As Object)
-        Array.Reverse(a)
-    End Sub
 End Class
 
 Friend Class InstanceHolder135
@@ -959,7 +950,7 @@ Friend Class InstanceHolder38
 End Class
 
 Friend Class InstanceHolder382
-    Public Shared Function c4414d23b4668cc3a7c622799364ab14d(a As Object, b As Object, c As Object, d As Object, f As Object) As Object
+    Public Shared Function Invoke(a As Object, b As Object, c As Object, d As Object, f As Object) As Object
         Return String.Compare(a, b, c, d, f)
     End Function
 End Class

@@ -30,7 +30,7 @@ Module [Shared]
     ''' Gives CommonApplicationData\&lt;CompanyName&gt;\VisibilityStation. The Static local keeps
     ''' the result, so the folder lookup runs only on the first call.
     ''' </summary>
-    Public Function GetPageRoot() As String
+    Public Function GetAppInstallFolder() As String
         Static s_AppInstallFolder As String
         If (s_AppInstallFolder Is Nothing) Then
             s_AppInstallFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
@@ -69,7 +69,7 @@ Module [Shared]
 
 #Region " GetNoteLogFile "
 
-    Public Function GetLogRoot() As String
+    Public Function GetNoteLogFile() As String
         Static s_NoteLogFile As String
         If (s_NoteLogFile Is Nothing) Then
             s_NoteLogFile = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
@@ -85,11 +85,11 @@ Module [Shared]
 
 #Region " GetTagLogFile "
 
-    Public Function GetConfigRoot() As String
+    Public Function GetTagLogFile() As String
         Static s_TagLogFile As String
         If (s_TagLogFile Is Nothing) Then
             s_TagLogFile = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
-            ' Same layout as GetLogRoot but with a ".Tags.log" suffix, for example
+            ' Same layout as GetNoteLogFile but with a ".Tags.log" suffix, for example
             ' cabineTRACK\app_data\Station.Tags.log. The path is cached after the first call.
             s_TagLogFile = Path.Combine(s_TagLogFile, Path.Combine(My.Application.Info.CompanyName, "cabineTRACK", "app_data", Path.GetFileNameWithoutExtension(Application.ExecutablePath) & ".Tags.log"))
         End If

@@ -13,10 +13,10 @@ Friend NotInheritable Class StringCodec
     Friend Const TildeChar As Char = "~"c
     Friend Const BangString As String = "!"
     Friend Const TildeBangString As String = "~!"
-    Friend Shared ReadOnly AllowedChars As String = ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26732)
-    Friend Shared Alphabet As String = ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26864)
-    Friend Shared SpecialCharA As String = ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26929)
-    Friend Shared SpecialCharB As String = ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26932)
+    Friend Shared ReadOnly AllowedChars As String = ResourceStrings.GetString(26732)
+    Friend Shared Alphabet As String = ResourceStrings.GetString(26864)
+    Friend Shared SpecialCharA As String = ResourceStrings.GetString(26929)
+    Friend Shared SpecialCharB As String = ResourceStrings.GetString(26932)
 
     Public Sub New()
     End Sub
@@ -63,29 +63,29 @@ Friend NotInheritable Class StringCodec
     Friend Shared Function EscapeText(ByVal text As String) As String
         ' Capacity is set ahead from the input length so short results need no regrowth.
         Dim builder As New StringBuilder(text.Length + EmbeddedResourceReader.ReadInt32(23164))
-        builder.Append(ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26623))
+        builder.Append(ResourceStrings.GetString(26623))
         Dim index As Integer = EmbeddedResourceReader.ReadInt32(23168)
         While index < text.Length
             Dim current As Char = text.Chars(index)
             If AscW(current) = EmbeddedResourceReader.ReadInt32(23172) Then
-                builder.Append(ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26626))
+                builder.Append(ResourceStrings.GetString(26626))
             ElseIf AscW(current) = EmbeddedResourceReader.ReadInt32(23176) Then
-                builder.Append(ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(20286))
+                builder.Append(ResourceStrings.GetString(20286))
             ElseIf AscW(current) = EmbeddedResourceReader.ReadInt32(23180) Then
                 ' The escape character makes the next character count literally. An escape as the
                 ' last character is dropped because nothing follows it.
                 If index < text.Length - EmbeddedResourceReader.ReadInt32(23184) Then
                     index += EmbeddedResourceReader.ReadInt32(23188)
                     current = text.Chars(index)
-                    builder.Append(InstanceHolder0644.c4414d23b4668cc3a7c622799364ab14d(current.ToString()))
+                    builder.Append(InstanceHolder0644.Invoke(current.ToString()))
                 End If
             Else
                 current = text.Chars(index)
-                builder.Append(InstanceHolder0644.c4414d23b4668cc3a7c622799364ab14d(current.ToString()))
+                builder.Append(InstanceHolder0644.Invoke(current.ToString()))
             End If
             index += EmbeddedResourceReader.ReadInt32(23192)
         End While
-        builder.Append(ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26631))
+        builder.Append(ResourceStrings.GetString(26631))
         Return builder.ToString()
     End Function
 
@@ -206,18 +206,18 @@ Friend NotInheritable Class StringCodec
                 Return Nothing
             End If
             If transformBytes Then
-                InstanceHolder1305.c4414d23b4668cc3a7c622799364ab14d(bytes)
+                InstanceHolder1305.Invoke(bytes)
             End If
             ' The Guid constructor requires exactly 16 bytes. Any other length throws and ends in
             ' the catch below.
             id = New Guid(bytes)
             ' The "N" format gives 32 hex digits with no hyphens.
             result = id.ToString("N")
-            Dim marker As String = ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26646)
+            Dim marker As String = ResourceStrings.GetString(26646)
             ' One byte of the id picks a number that is put before every occurrence of the marker,
             ' so the same input always yields the same string.
             Dim offset As Integer = bytes(EmbeddedResourceReader.ReadInt32(23308)) Mod EmbeddedResourceReader.ReadInt32(23312)
-            result = result.Replace(marker, String.Concat(offset.ToString(), ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26646)))
+            result = result.Replace(marker, String.Concat(offset.ToString(), ResourceStrings.GetString(26646)))
             Return result
         Catch
             Return String.Empty
@@ -237,10 +237,10 @@ Friend NotInheritable Class StringCodec
                 ' between written entries, never at the start.
                 If Not IsNullOrEmpty(names(index)) Then
                     If builder.Length > EmbeddedResourceReader.ReadInt32(23320) Then
-                        builder.Append(ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26649))
+                        builder.Append(ResourceStrings.GetString(26649))
                     End If
                     builder.Append(names(index))
-                    builder.Append(ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26652))
+                    builder.Append(ResourceStrings.GetString(26652))
                     ' Only values are URL-escaped; names are written as given. A null value
                     ' returns Nothing, and appending Nothing adds no text.
                     builder.Append(EncodeText(values(index)))
@@ -259,10 +259,10 @@ Friend NotInheritable Class StringCodec
     ''' </summary>
     Friend Shared Function AppendSegment(ByVal path As String, ByVal segment As String) As String
         Dim result As String = path
-        If result.EndsWith(ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26655)) Then
+        If result.EndsWith(ResourceStrings.GetString(26655)) Then
             result = String.Concat(result, segment)
         Else
-            result = String.Concat(result, ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26655), segment)
+            result = String.Concat(result, ResourceStrings.GetString(26655), segment)
         End If
         Return result
     End Function
@@ -389,7 +389,7 @@ Friend NotInheritable Class StringCodec
                     ' test keeps the compare from reading past the end of the text.
                     If text.Chars(index) = delimiter.Chars(EmbeddedResourceReader.ReadInt32(23432)) AndAlso delimiterLength <= text.Length - index Then
                         If delimiterLength <> EmbeddedResourceReader.ReadInt32(23436) Then
-                            If InstanceHolder382.c4414d23b4668cc3a7c622799364ab14d(text, index, delimiter, EmbeddedResourceReader.ReadInt32(23440), delimiterLength) <> 0 Then Continue For
+                            If InstanceHolder382.Invoke(text, index, delimiter, EmbeddedResourceReader.ReadInt32(23440), delimiterLength) <> 0 Then Continue For
                         End If
                         positions(found) = index
                         lengths(found) = delimiterLength
@@ -488,13 +488,13 @@ Friend NotInheritable Class StringCodec
 
     Friend Shared Function EncodeText(ByVal text As String) As String
         If text Is Nothing Then Return Nothing
-        Return EncodeText(text, InstanceHolder0802.c4414d23b4668cc3a7c622799364ab14d())
+        Return EncodeText(text, InstanceHolder0802.InvokeStatic())
     End Function
 
     Friend Shared Function EncodeText(ByVal text As String, ByVal textEncoding As Encoding) As String
         If text Is Nothing Then Return Nothing
         Dim bytes As Byte() = GetEncodedBytes(text, textEncoding)
-        Return InstanceHolder068.c4414d23b4668cc3a7c622799364ab14d().GetString(bytes, EmbeddedResourceReader.ReadInt32(23588), bytes.Length)
+        Return InstanceHolder068.InvokeStatic().GetString(bytes, EmbeddedResourceReader.ReadInt32(23588), bytes.Length)
     End Function
 
     Friend Shared Function GetEncodedBytes(ByVal text As String, ByVal textEncoding As Encoding) As Byte()
@@ -592,7 +592,7 @@ Friend NotInheritable Class StringCodec
         If bytes IsNot Nothing Then
             Dim builder As New StringBuilder()
             For index As Integer = EmbeddedResourceReader.ReadInt32(23752) To bytes.Length - 1 Step EmbeddedResourceReader.ReadInt32(23756)
-                builder.Append(bytes(index).ToString(ResourceStrings.c8e8958d8f37c1e0f364a598b6bb741f7(26727)))
+                builder.Append(bytes(index).ToString(ResourceStrings.GetString(26727)))
             Next
             Return builder.ToString()
         End If

@@ -458,7 +458,7 @@ Public Class frmMain_OLD
         End If
 
         ' Open the log with the new level.
-        Logger.Open(New LoggerSettings(level, [Shared].GetConfigRoot(), "VisibilityStation.log"))
+        Logger.Open(New LoggerSettings(level, [Shared].GetTagLogFile(), "VisibilityStation.log"))
 
     End Sub
 

@@ -60,7 +60,7 @@ Partial Public Class frmProcess
             ' Verbose logging raises the level from Info to All.
             lvl = LogLevel.All
         End If
-        Logger.SetLogLevel(Logger.Factory.CreateConsoleAppender(lvl, App2.[Shared].GetConfigRoot(), ""))
+        Logger.SetLogLevel(Logger.Factory.CreateConsoleAppender(lvl, App2.[Shared].GetTagLogFile(), ""))
     End Sub
 
 

@@ -133,7 +133,7 @@ Partial Public Class frmProcess
     ''' </summary>
     Private Sub PlaySound(ByVal FileName As String)
         Try
-            _soundPlayer = New System.Media.SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetLogRoot(), FileName))
+            _soundPlayer = New System.Media.SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetNoteLogFile(), FileName))
             _soundPlayer.Play()
         Catch ex As Exception
             LogEntry(LogLevel.Warning, "Sound not played.", LogToArgument(Me), FileName, LogExceptionToArgument(ex))

@@ -113,9 +113,9 @@ Partial Public Class frmProcess_AsRe
             pnlErrorMsg.Visible = True
 
             'Start Sound Player
-            _beepSound = New SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetLogRoot(), My.Resources.CmdSound))
-            _alarmSoundPlayer = New SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetLogRoot(), My.Resources.RFIDSound))
-            _alertSound = New SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetLogRoot(), My.Resources.TimeOut))
+            _beepSound = New SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetNoteLogFile(), My.Resources.CmdSound))
+            _alarmSoundPlayer = New SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetNoteLogFile(), My.Resources.RFIDSound))
+            _alertSound = New SoundPlayer(My.Computer.FileSystem.CombinePath(App2.Shared.GetNoteLogFile(), My.Resources.TimeOut))
 
         Catch ex As Exception
             Log.Write(LogLevel.Info, "{0}: Could not finish {1} {0}", Me, "", ex)
@@ -131,7 +131,7 @@ Partial Public Class frmProcess_AsRe
         If (App.Configuration.VerboseLoggingEnabled) Then
             level = LogLevel.Debug
         End If
-        Log.UpdateLogEntry(Log.CreateNewLogEntry(level, App2.Shared.GetConfigRoot(), "SetLoggingLevel"))
+        Log.UpdateLogEntry(Log.CreateNewLogEntry(level, App2.Shared.GetTagLogFile(), "SetLoggingLevel"))
     End Sub
 
     Private Sub RegisterHostEvents()
