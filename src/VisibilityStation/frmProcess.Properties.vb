@@ -33,15 +33,15 @@ Partial Public Class frmProcess
     End Property
 
     ''' <summary>
-    ''' Reads and writes the _recordLimit field with no range check, so zero or negative values are
+    ''' Reads and writes the _clearScrnDisplay field with no range check, so zero or negative values are
     ''' stored as given.
     ''' </summary>
     Public Property ClearScrnDisplay As Integer
         Get
-            Return Me._recordLimit
+            Return Me._clearScrnDisplay
         End Get
         Set(value As Integer)
-            Me._recordLimit = value
+            Me._clearScrnDisplay = value
         End Set
     End Property
 

@@ -127,12 +127,12 @@ Partial Public Class frmProcess
 			If RenleTro.FTDI.FTDI.ListDevices(devices, status) Then
 
 				' When several matching devices are attached, the last one listed wins. If none
-				' match, _statusText keeps its earlier value.
+				' match, _deviceSerial keeps its earlier value.
 				For Each d As RenleTro.FTDI.FTDI.DeviceInfo In devices
 
 					If d.ID = RenleTro.FTDI.FTDI.UM245R OrElse d.ID = RenleTro.FTDI.FTDI.TMUSBSERIAL Then
 
-						_statusText = d.SerialNumber
+						_deviceSerial = d.SerialNumber
 
 					End If
 
@@ -181,7 +181,7 @@ Partial Public Class frmProcess
                 If Me._reader.SetReadMode(1) Then
 
                     ' Auto-restart is set only when read mode 1 is accepted.
-                    _autoRestart = True
+                    _isConnected = True
                     Return
 
                 End If
@@ -190,11 +190,11 @@ Partial Public Class frmProcess
 
             End If
 
-			If _statusText <> String.Empty Then
+			If _deviceSerial <> String.Empty Then
 
 				' Settings are applied before InitializeDevice. An empty serial leaves the
 				' instance's own value unchanged.
-				Me._reader.SerialNumber = _statusText
+				Me._reader.SerialNumber = _deviceSerial
 
 			End If
 

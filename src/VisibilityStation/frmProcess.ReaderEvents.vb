@@ -46,15 +46,15 @@ Partial Public Class frmProcess
             ElseIf (connected) Then
                 ssReaderStatus.Text = "Connection Status: Connected"
                 ssReaderStatus.ForeColor = Color.Green
-                _autoRestart = True
+                _isConnected = True
                 Call ApplyAntennaSetting()
             Else
-                _autoRestart = False
+                _isConnected = False
                 ssReaderStatus.Text = "Connection Status: Not Connected"
                 ssReaderStatus.ForeColor = Color.Red
-                ' The device search runs only while no status text is held, so a value already
+                ' The device search runs only while no device serial number is held, so a value already
                 ' known is reused.
-                If _statusText Is Nothing OrElse String.IsNullOrEmpty(_statusText.Trim()) Then
+                If _deviceSerial Is Nothing OrElse String.IsNullOrEmpty(_deviceSerial.Trim()) Then
                     Call FindDeviceSerialNumber()
                 End If
             End If
@@ -86,12 +86,12 @@ Partial Public Class frmProcess
                         ApplyAntennaSetting()
                     Case (M5eControl.CtrlState.Faulted)
                         tmrFlash.Enabled = True
-                        If _statusText Is Nothing OrElse String.IsNullOrEmpty(_statusText.Trim()) Then
+                        If _deviceSerial Is Nothing OrElse String.IsNullOrEmpty(_deviceSerial.Trim()) Then
                             FindDeviceSerialNumber()
-                            ' A port that is already set is kept. The status text only fills in a
+                            ' A port that is already set is kept. The device serial number only fills in a
                             ' blank port.
                             If _reader.SerialNumber Is Nothing OrElse String.IsNullOrEmpty(_reader.SerialNumber.Trim()) Then
-                                _reader.SerialNumber = _statusText
+                                _reader.SerialNumber = _deviceSerial
                             End If
                         End If
                         DisconnectReader()

@@ -82,10 +82,10 @@ Partial Public Class frmProcess
 
                 ' The host option is on only when auto-restart is set and the controller reports
                 ' online.
-                _hasHostOption = If((_autoRestart And
+                _isHostActive = If((_isConnected And
                      mHostCtrl.VibrationControlOnline), True, False)
 
-                mHostCtrl.UsePLC(_hasHostOption, mHostCtrl.VibrationControlOnline, _autoRestart)
+                mHostCtrl.UsePLC(_isHostActive, mHostCtrl.VibrationControlOnline, _isConnected)
             End If
 
         Catch ex As Exception

@@ -80,14 +80,14 @@ Partial Public Class frmProcess
     ''' Any nonzero stored integer makes this flag True; only zero gives False. The same rule holds
     ''' for the other flags read this way.
     ''' </summary>
-    Private _hasHostOption As Boolean = App2.EmbeddedResourceReader.ReadInt32(6984) <> 0
+    Private _isHostActive As Boolean = App2.EmbeddedResourceReader.ReadInt32(6984) <> 0
     ''' <summary>
     ''' Each form instance creates its own reader control when it is constructed.
     ''' </summary>
     Private _reader As M5eControl = New M5eControl()
-    Private _autoRestart As Boolean = App2.EmbeddedResourceReader.ReadInt32(6988) <> 0
+    Private _isConnected As Boolean = App2.EmbeddedResourceReader.ReadInt32(6988) <> 0
     Private _hasLogOption As Boolean = App2.EmbeddedResourceReader.ReadInt32(6992) <> 0
-    Private _statusText As String = String.Empty
+    Private _deviceSerial As String = String.Empty
     ''' <summary>
     ''' CType does not check the integer against the enum's members, so a stored value with no
     ''' matching member is kept as it is.
@@ -98,7 +98,7 @@ Partial Public Class frmProcess
     Private _tagManager As RFIDTagManager = Nothing
     Private _readCount As Integer = App2.EmbeddedResourceReader.ReadInt32(7004)
     Private _isTagReadEnabled As Boolean = App2.EmbeddedResourceReader.ReadInt32(7008) <> 0
-    Private _recordLimit As Integer = App2.EmbeddedResourceReader.ReadInt32(7012)
+    Private _clearScrnDisplay As Integer = App2.EmbeddedResourceReader.ReadInt32(7012)
     Private _lastTagId As String = String.Empty
     Private _dailyRecord As DailyRecord
     Private _soundPlayer As SoundPlayer
