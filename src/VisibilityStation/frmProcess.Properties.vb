@@ -13,11 +13,6 @@ Namespace VisibilityStation
 Partial Public Class frmProcess
     Inherits System.Windows.Forms.Form
 
-#Region " Designer Variables "
-
-
-#End Region ' Designer Variables 
-
 #Region " Privates "
 
     ''' <summary>

@@ -52,8 +52,8 @@ Partial Public Class frmProcess
                 _isConnected = False
                 ssReaderStatus.Text = "Connection Status: Not Connected"
                 ssReaderStatus.ForeColor = Color.Red
-                ' The device search runs only while no device serial number is held, so a value already
-                ' known is reused.
+                ' The device search runs only while no device serial number is held, so a value
+                ' already known is reused.
                 If _deviceSerial Is Nothing OrElse String.IsNullOrEmpty(_deviceSerial.Trim()) Then
                     Call FindDeviceSerialNumber()
                 End If
@@ -88,8 +88,8 @@ Partial Public Class frmProcess
                         tmrFlash.Enabled = True
                         If _deviceSerial Is Nothing OrElse String.IsNullOrEmpty(_deviceSerial.Trim()) Then
                             FindDeviceSerialNumber()
-                            ' A port that is already set is kept. The device serial number only fills in a
-                            ' blank port.
+                            ' A port that is already set is kept. The device serial number only
+                            ' fills in a blank port.
                             If _reader.SerialNumber Is Nothing OrElse String.IsNullOrEmpty(_reader.SerialNumber.Trim()) Then
                                 _reader.SerialNumber = _deviceSerial
                             End If

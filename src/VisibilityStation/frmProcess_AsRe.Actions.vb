@@ -24,7 +24,8 @@ Partial Public Class frmProcess_AsRe
                 key = Replace(key, "-", " ")
                 .AutoSize = False
                 .Text = Trim(key) & ":"
-                ' Rows are 1-based and stack below the station label and the remake button with a 5px gap.
+                ' Rows are 1-based and stack below the station label and the remake button with a
+                ' 5px gap.
                 ' With spacing 25 and heights 20 and 30, row 3 gives 50+20+30+5=105.
                 .Top = ((row - 1) * _rowSpacing) + lblStation.Height + btnRemake.Height + 5
             End With
